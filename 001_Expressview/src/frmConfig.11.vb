@@ -1,0 +1,195 @@
+Option Explicit Off
+Imports System.text
+Imports System.IO
+Imports Microsoft.Win32
+Partial Public Class frmConfig
+    Inherits System.Windows.Forms.Form
+
+    Private Sub txtSMTPPort_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSMTPPort.TextChanged
+
+    End Sub
+
+    Private Sub txtWeb_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtWeb.KeyPress
+        ' Control characters are let through so Backspace and editing shortcuts still work in the
+        ' port field.
+        If Char.IsDigit(e.KeyChar) Or Char.IsControl(e.KeyChar) Then
+            e.Handled = False
+        Else
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub txtRtsp_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtRtsp.KeyPress
+        If Char.IsDigit(e.KeyChar) Or Char.IsControl(e.KeyChar) Then
+            e.Handled = False
+        Else
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub JobList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JobList.SelectedIndexChanged
+
+    End Sub
+
+   
+    ''' <summary>
+    ''' The path is relative to HKEY_LOCAL_MACHINE. Returns False, with no message, when the key is
+    ''' missing or when the delete throws.
+    ''' </summary>
+    Private Function DeleteSubKey(ByVal sKey As String, ByVal sKeyName As String) As Boolean
+
+        Dim oReg As RegistryKey
+        Dim oKey As RegistryKey
+
+        oReg = Registry.LocalMachine
+        Try
+            oKey = oReg.OpenSubKey(sKey, True)
+
+            If oKey Is Nothing Then
+                Return False
+            Else
+                oKey.DeleteValue(sKeyName)
+                Return True
+            End If
+
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+
+    ''' <summary>
+    ''' Creates the key under HKEY_LOCAL_MACHINE if it is absent. "sz" stores a string, "dword" a
+    ''' DWord, and any other type an expandable string. A DWord value must convert to an integer or
+    ''' SetValue throws.
+    ''' </summary>
+    Private Function WriteSubKey(ByVal sKey As String, ByVal sKeyName As String, ByVal sKeyValue As String, ByVal regtype As String) As Boolean
+
+        Dim oReg As RegistryKey
+        Dim oKey As RegistryKey
+
+        oReg = Registry.LocalMachine
+
+        Try
+            oKey = oReg.OpenSubKey(sKey, True)
+
+            If oKey Is Nothing Then oKey = oReg.CreateSubKey(sKey)
+            Select Case regtype
+                Case "sz"
+                    oKey.SetValue(sKeyName, sKeyValue, RegistryValueKind.String)
+                Case "dword"
+                    oKey.SetValue(sKeyName, sKeyValue, RegistryValueKind.DWord)
+                Case Else
+                    oKey.SetValue(sKeyName, sKeyValue, RegistryValueKind.ExpandString)
+            End Select
+            Return True
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error: Writing Registry Value", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End Try
+    End Function
+
+
+    ''' <summary>
+    ''' Unlike the other two helpers, sKey must be a full path that starts with the hive name.
+    ''' </summary>
+    Private Function getSubKey(ByVal sKey As String, ByVal sKeyName As String) As String
+        Try
+            Dim oRegValue As Object = _
+            My.Computer.Registry.GetValue(sKey, sKeyName, Nothing)
+            Return oRegValue
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error: Writing Registry Value", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A new address makes the detected model stale, so save stays disabled and the detection panel
+    ''' hidden until detection runs again.
+    ''' </summary>
+    Private Sub txtIP_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtIP.TextChanged
+        labModel.Text = ""
+        labModel.Tag = ""
+        pnlDetect.Visible = False
+        cmdSaveCam.Enabled = False
+    End Sub
+
+    Private Sub txtAlarmSpace_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAlarmSpace.TextChanged
+
+    End Sub
+
+    Private Sub txtAttachNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAttachNumber.TextChanged
+        ' An empty field is skipped so the user can clear it before typing. Writing "1" raises
+        ' this event again, but that value is in range, so it does not loop.
+        If txtAttachNumber.Text <> "" Then
+            If CInt(txtAttachNumber.Text) > 3 Or CInt(txtAttachNumber.Text) <= 0 Then
+                MsgBox(GL("IDS_OPTS_UI_MAILATTACHNUM", "Number of attachments") & ": (1~3)", MsgBoxStyle.Information)
+                txtAttachNumber.Text = "1"
+            End If
+
+        End If
+    End Sub
+
+    Private Sub frmConfig_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        ' Draws only on the second tab with a record selected. Anything drawn through
+        ' CreateGraphics is lost on the next repaint.
+        If TabControl1.SelectedIndex = 1 Then
+
+            If RecordList.SelectedItems.Count > 0 Then
+                Dim g As Graphics = picMaskView.CreateGraphics()
+                Dim myPen As Pen = New Pen(Color.FromArgb(labColor.BackColor.R, labColor.BackColor.G, labColor.BackColor.B))
+                For i As Integer = 0 To 767
+                    If MaskAreaData(i) = True Then
+                        ' Cell i sits at column i Mod 32 and row i \ 32, 11 by 12 pixels. For
+                        ' example, i = 33 gives x = 11, y = 12, and the whole grid is 352 by 288.
+                        g.DrawRectangle(myPen, (i Mod 32) * 11, (i \ 32) * 12, 11, 12)
+                    End If
+
+                Next
+            End If
+        End If
+    End Sub
+    ''' <summary>
+    ''' Task Scheduler schema 1.2. It runs 10 seconds after logon at the highest available level,
+    ''' with no time limit or battery stop. It overwrites any existing task.xml.
+    ''' </summary>
+    Public Sub Genxmlfile()
+        Dim path As String = Application.StartupPath & "\task.xml"
+        Dim xmlString As String = ""
+        xmlString = xmlString & "<?xml version='1.0' ?>" & vbNewLine
+        xmlString = xmlString & "<Task version='1.2' xmlns='http://schemas.microsoft.com/windows/2004/02/mit/task'>" & vbNewLine
+        xmlString = xmlString & "<Triggers>" & vbNewLine
+        xmlString = xmlString & "<LogonTrigger>" & vbNewLine
+        xmlString = xmlString & "    <Enabled>true</Enabled>" & vbNewLine
+        xmlString = xmlString & "    <Delay>PT10S</Delay>" & vbNewLine
+        xmlString = xmlString & "</LogonTrigger>" & vbNewLine
+        xmlString = xmlString & "</Triggers>" & vbNewLine
+        xmlString = xmlString & "<Principals>" & vbNewLine
+        xmlString = xmlString & "<Principal id='Author'>" & vbNewLine
+        xmlString = xmlString & "    <LogonType>InteractiveToken</LogonType>" & vbNewLine
+        xmlString = xmlString & "    <RunLevel>HighestAvailable</RunLevel>" & vbNewLine
+        xmlString = xmlString & "</Principal>" & vbNewLine
+        xmlString = xmlString & "</Principals>" & vbNewLine
+        xmlString = xmlString & "<Settings>" & vbNewLine
+        xmlString = xmlString & "    <IdleSettings>" & vbNewLine
+        xmlString = xmlString & "        <StopOnIdleEnd>false</StopOnIdleEnd>" & vbNewLine
+        xmlString = xmlString & "        <RestartOnIdle>false</RestartOnIdle>" & vbNewLine
+        xmlString = xmlString & "    </IdleSettings>" & vbNewLine
+        xmlString = xmlString & "    <DisallowStartIfOnBatteries>false</DisallowStartIfOnBatteries>" & vbNewLine
+        xmlString = xmlString & "    <ExecutionTimeLimit>PT0S</ExecutionTimeLimit>" & vbNewLine
+        xmlString = xmlString & "    <StopIfGoingOnBatteries>false</StopIfGoingOnBatteries>" & vbNewLine
+        xmlString = xmlString & "</Settings>" & vbNewLine
+        xmlString = xmlString & "<Actions Context='Author'>" & vbNewLine
+        xmlString = xmlString & "    <Exec>" & vbNewLine
+        ' The path is quoted so spaces work, and it is found only if the executable is named after
+        ' ProductName.
+        xmlString = xmlString & "        <Command>""" & Application.StartupPath & "\" & Application.ProductName & ".exe""" & "</Command>" & vbNewLine
+        xmlString = xmlString & "    </Exec>" & vbNewLine
+        xmlString = xmlString & "</Actions>" & vbNewLine
+        xmlString = xmlString & "</Task>" & vbNewLine
+        My.Computer.FileSystem.WriteAllText(path, xmlString, False, System.Text.Encoding.ASCII)
+    End Sub
+End Class
