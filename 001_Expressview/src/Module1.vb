@@ -657,4 +657,7 @@ L0:
         End Try
         Return bRet
     End Function
+    Public Sub LogMessage(ByVal FormName As String, ByVal ProcName As String, ByVal ex As Exception)
+        My.Computer.FileSystem.WriteAllText(DBPath & "\" & Application.ProductName & ".log", Format(Now, "yyyy/MM/dd HH:mm:ss") & " " & FormName & "." & ProcName & ": " & ex.Message & vbCrLf, True)
+    End Sub
 End Module

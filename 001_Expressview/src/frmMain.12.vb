@@ -148,7 +148,7 @@ Partial Public Class frmMain
                 Next
                 If i = 0 Then
                     RecFlag = ""
-                    nRet = SScheduleStop()
+                    Call SScheduleStop()
                 End If
                 ' Cleared even when channels are still recording, so the next click always takes
                 ' the start branch.

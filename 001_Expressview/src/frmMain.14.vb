@@ -294,7 +294,7 @@ Partial Public Class frmMain
             CallWatchDog(True)
             Timer2.Enabled = True
         Catch ex As Exception
-            WatchDogTimer.Enabled = False
+            Timer2.Enabled = False
             LogMessage(Me.Name, "tmConnect_Tick", ex)
         End Try
 
