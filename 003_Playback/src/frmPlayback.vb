@@ -142,7 +142,7 @@ Public Class frmPlayback
                             tmpvalue = IniFile.ReadIni(tmppath, "U" & i, "RCAM" & tmpi + 1)
                             If tmpvalue <> "" Then
                                 For tmpj = 0 To 15
-                                    If (CInt(tmpvalue) And 2 ^ tmpj) = 2 ^ tmpj Then
+                                    If (CLng(tmpvalue) And 2 ^ (tmpj + tmpi * 16)) = 2 ^ (tmpj + tmpi * 16) Then
                                         UCam(tmpj + (tmpi * 16)) = True
                                     Else
                                         UCam(tmpj + (tmpi * 16)) = False
@@ -163,7 +163,7 @@ Public Class frmPlayback
         End If
         If Me.Width <> 1024 Then Me.Width = 1024
         If Me.Height <> 768 Then Me.Height = 768
-        imgpath = Application.StartupPath & "\themePB\"
+        imgpath = Application.StartupPath & "/themePB/"
         If Not My.Computer.FileSystem.DirectoryExists(imgpath) Then
             MsgBox("The UI load failed, application will close now.", MsgBoxStyle.Critical)
             End
