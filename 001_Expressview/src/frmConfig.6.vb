@@ -354,6 +354,27 @@ Partial Public Class frmConfig
 	End Sub
 	
 	''' <summary>
+	''' True when the two jobs share a camera and either a weekly half-hour block or an overlapping
+	''' dated period. Periods are 24 hex characters, start then end, each of fixed width, so text
+	''' order is time order.
+	''' </summary>
+	Private Function ScheConflictCheck(ByVal strWeekly1 As String, ByVal strPeriod1 As String, ByVal iCriteria1 As Integer, ByVal iCam1_0 As Integer, ByVal iCam1_1 As Integer, ByVal iCam1_2 As Integer, ByVal iCam1_3 As Integer, ByVal strWeekly2 As String, ByVal strPeriod2 As String, ByVal iCriteria2 As Short, ByVal iCam2_0 As Integer, ByVal iCam2_1 As Integer, ByVal iCam2_2 As Integer, ByVal iCam2_3 As Integer) As Boolean
+		Dim iLoop As Integer
+		
+		If ((iCam1_0 And iCam2_0) Or (iCam1_1 And iCam2_1) Or (iCam1_2 And iCam2_2) Or (iCam1_3 And iCam2_3)) = 0 Then Return False
+		For iLoop = 1 To Math.Min(Len(strWeekly1), Len(strWeekly2)) - 1 Step 2
+			If (Val("&H" & Mid(strWeekly1, iLoop, 2)) And Val("&H" & Mid(strWeekly2, iLoop, 2))) <> 0 Then Return True
+		Next 
+		If strPeriod1 = "" Or strPeriod2 = "" Then Return False
+		For Each Period1 As String In Split(strPeriod1, ",")
+			For Each Period2 As String In Split(strPeriod2, ",")
+				If Mid(Period1, 1, 12) <= Mid(Period2, 13, 12) And Mid(Period2, 1, 12) <= Mid(Period1, 13, 12) Then Return True
+			Next 
+		Next 
+		Return False
+	End Function
+	
+	''' <summary>
 	''' Zero-width columns hold data only; refusing a resize keeps them hidden.
 	''' </summary>
 	Private Sub JobList_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles JobList.ColumnWidthChanging

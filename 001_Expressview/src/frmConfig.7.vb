@@ -67,6 +67,20 @@ Partial Public Class frmConfig
 
     End Sub
 
+    ''' <summary>
+    ''' Repaints picMaskView, so cleared cells disappear, and outlines every masked cell with the
+    ''' given pen, as the Paint handler does.
+    ''' </summary>
+    Private Sub DrawMask(ByVal theDrawPen As Pen)
+        Dim theGrahpics As Graphics
+
+        picMaskView.Refresh()
+        theGrahpics = picMaskView.CreateGraphics()
+        For i As Integer = 0 To 767
+            If MaskAreaData(i) Then theGrahpics.DrawRectangle(theDrawPen, (i Mod 32) * 11, (i \ 32) * 12, 11, 12)
+        Next
+    End Sub
+
     Private Sub SetMaskData(ByVal x As Single, ByVal Y As Single)
         Dim i As Single
         Dim j As Single

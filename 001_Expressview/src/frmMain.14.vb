@@ -128,6 +128,53 @@ Partial Public Class frmMain
             Split64.Enabled = False
         End If
     End Sub
+    ''' <summary>
+    ''' Lays out split tiles inside pnlVideo at its current size, from camera nowIndex on and
+    ''' wrapping past the last channel; the first tiles of the 6, 8, 10 and 13 layouts are larger
+    ''' (column, row, span in big). Every other tile is hidden.
+    ''' </summary>
+    Private Sub DisplayLayout(ByVal split As Integer)
+        Dim cols As Integer = 4, rows As Integer = 4
+        Dim big() As Integer = {}
+        Dim x, y, span, ch, cell As Integer
+        Select Case split
+            Case 1 : cols = 1 : rows = 1
+            Case 4 : cols = 2 : rows = 2
+            Case 6 : cols = 3 : rows = 3 : big = New Integer() {0, 0, 2}
+            Case 8 : big = New Integer() {0, 0, 3}
+            Case 9 : cols = 3 : rows = 3
+            Case 10 : big = New Integer() {0, 0, 2, 2, 0, 2}
+            Case 13 : big = New Integer() {1, 1, 2}
+            Case 32 : cols = 8
+            Case 64 : cols = 8 : rows = 8
+        End Select
+        Dim used(cols * rows - 1) As Boolean
+        Dim w As Integer = pnlVideo.Width \ cols, h As Integer = pnlVideo.Height \ rows
+
+        For ch = 0 To MaxChannel - 1
+            pnlCam(ch).Visible = False
+        Next
+        For k As Integer = 0 To Math.Min(split, nowChan) - 1
+            ch = (k + nowIndex) Mod nowChan
+            If k * 3 < big.Length Then
+                x = big(k * 3) : y = big(k * 3 + 1) : span = big(k * 3 + 2)
+                For i As Integer = 0 To span * span - 1
+                    used((y + i \ span) * cols + x + i Mod span) = True
+                Next
+            Else
+                Do While used(cell)
+                    cell = cell + 1
+                Loop
+                x = cell Mod cols : y = cell \ cols : span = 1
+                used(cell) = True
+            End If
+            pnlCam(ch).SetBounds(x * w, y * h, w * span, h * span)
+            pnlTitle(ch).Width = w * span - 1
+            pnlStatus(ch).Left = pnlTitle(ch).Width - 74
+            picVideo(ch).Size = New System.Drawing.Size(w * span - 1, h * span - 17)
+            pnlCam(ch).Visible = True
+        Next
+    End Sub
     Private Sub tmConnect_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmConnect.Tick
         ' The timer is stopped first so this runs once; the DoEvents calls below would otherwise
         ' let another tick start the connect loop again.
