@@ -26,8 +26,8 @@ Public Class IniFile
 
 
     Private Declare Auto Function WritePrivateProfileString Lib "kernel32" (ByVal lpApplicationName As String, _
-                                            ByVal lpKeyName As String, _
-                                            ByVal lpString As String, _
+                                            <MarshalAs(UnmanagedType.LPTStr)> ByVal lpKeyName As String, _
+                                            <MarshalAs(UnmanagedType.LPTStr)> ByVal lpString As String, _
                                             ByVal lpFileName As String) As Int32
     Public Shared Function ReadIni(ByVal INIpath As String, ByVal sectionName As String, ByVal keyName As String) As String
 
