@@ -82,11 +82,16 @@ Namespace AxWMPLib
             Return New WMPLib.IWMPMedia(bstrURL)
         End Function
 
-        ' Opening takes one clock tick: transitioning, then playing. A media that can't be opened stays unplayed.
+        ' Opening takes one clock tick: transitioning, then playing; a paused media plays on at once. A media that can't be opened stays unplayed.
         Friend Sub DoPlay()
             If currentMedia Is Nothing OrElse currentMedia.duration <= 0 Then Exit Sub
             If state = WMPLib.WMPPlayState.wmppsPlaying OrElse state = WMPLib.WMPPlayState.wmppsTransitioning Then Exit Sub
-            SetState(WMPLib.WMPPlayState.wmppsTransitioning)
+            If state = WMPLib.WMPPlayState.wmppsPaused Then
+                lastTick = Date.Now
+                SetState(WMPLib.WMPPlayState.wmppsPlaying)
+            Else
+                SetState(WMPLib.WMPPlayState.wmppsTransitioning)
+            End If
             clock.Start()
         End Sub
 
