@@ -66,7 +66,7 @@ Public Class frmPBSnapshot
 
     If My.Computer.FileSystem.DirectoryExists(path) Then
       ' The file keeps the snapshot's name and is written as JPEG whatever its extension.
-      filename = path & "\" & PBSnapshotFile
+      filename = path & "/" & PBSnapshotFile
       PictureBox1.Image.Save(filename, ImageFormat.Jpeg)
       Me.Close()
     End If
@@ -80,7 +80,7 @@ Public Class frmPBSnapshot
     labSharpness.Text = ""
     labSoften.Text = ""
 
-    fullname = SnapshotPath & "\" + PBSnapshotFile
+    fullname = SnapshotPath & "/" + PBSnapshotFile
 
     If My.Computer.FileSystem.FileExists(fullname) Then
       ' Image.FromFile keeps the file locked for as long as the image exists.

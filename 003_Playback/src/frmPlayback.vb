@@ -486,11 +486,11 @@ Public Class frmPlayback
     End Sub
     Private Sub cmdImageprocess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImageprocess.Click
         PBSnapshotFile = "PB" & Format(Now, "yyyyMMddhhmmss") & ".JPG"
-        SnapshotPath = Application.StartupPath & "\Snapshot"
+        SnapshotPath = Application.StartupPath & "/Snapshot"
         If Not My.Computer.FileSystem.DirectoryExists(SnapshotPath) Then
             My.Computer.FileSystem.CreateDirectory(SnapshotPath)
         End If
-        SaveImage(CaptureScreen(sx, sy), SnapshotPath & "\" & PBSnapshotFile, Imaging.ImageFormat.Jpeg)
+        SaveImage(CaptureScreen(sx, sy), SnapshotPath & "/" & PBSnapshotFile, Imaging.ImageFormat.Jpeg)
         Dim frmPBSnapshot As New frmPBSnapshot
         frmPBSnapshot.Owner = Me
         frmPBSnapshot.ShowDialog()
