@@ -142,7 +142,7 @@ Public Class frmPlayback
                             tmpvalue = IniFile.ReadIni(tmppath, "U" & i, "RCAM" & tmpi + 1)
                             If tmpvalue <> "" Then
                                 For tmpj = 0 To 15
-                                    If (CLng(tmpvalue) And 2 ^ (tmpj + tmpi * 16)) = 2 ^ (tmpj + tmpi * 16) Then
+                                    If ((CLng(tmpvalue) >> (tmpj + tmpi * 16)) And 1) = 1 Then
                                         UCam(tmpj + (tmpi * 16)) = True
                                     Else
                                         UCam(tmpj + (tmpi * 16)) = False
