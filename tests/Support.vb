@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What the tests share: message boxes answered and kept, the message loop pumped, and the
 ''' folder the programs run from.
