@@ -28,7 +28,7 @@ Public Class frmLogin
         Dim tmpC As String = ""
         Dim StartMode As String = ""
         Dim sysdefaultlcid As Long
-        imgPath = Application.StartupPath & "\theme\"
+        imgPath = Application.StartupPath & "/theme/"
         If My.Computer.FileSystem.DirectoryExists(imgPath) = False Then
             MsgBox("The UI load failed, application will close now.", MsgBoxStyle.Critical)
             End
