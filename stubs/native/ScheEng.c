@@ -150,8 +150,9 @@ static void *run(void *arg)
 	pthread_mutex_lock(&lock);
 	while (!stopping) {
 		pthread_mutex_unlock(&lock);
+		clock_gettime(CLOCK_REALTIME, &until);
 		for (c = 0; c < CAMERAS; c++) {
-			m = mode_now(c, time(NULL));
+			m = mode_now(c, until.tv_sec);
 			if (m == state[c])
 				continue;
 			if (state[c] >= 0)
@@ -163,7 +164,7 @@ static void *run(void *arg)
 		pthread_mutex_lock(&lock);
 		clock_gettime(CLOCK_REALTIME, &until);
 		until.tv_sec++;
-		until.tv_nsec = 0;
+		until.tv_nsec = 10000000;
 		if (!stopping)
 			pthread_cond_timedwait(&wake, &lock, &until);
 	}
