@@ -234,7 +234,7 @@ Public Class frmLogin
 
                                 If imgUCam <> "0" Then
                                     For imgCount = 0 To 15
-                                        If (imgUCam And (2 ^ (imgCount + Rcount * 16))) = (2 ^ (imgCount + Rcount * 16)) Then
+                                        If ((CLng(imgUCam) >> (imgCount + Rcount * 16)) And 1) = 1 Then
                                             UCam(imgCount + Rcount * 16) = True
                                         Else
                                             UCam(imgCount + Rcount * 16) = False
