@@ -132,7 +132,7 @@ Partial Public Class frmConfig
         End If
     End Sub
 
-    Private Sub frmConfig_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmConfig_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         ' Draws only on the second tab with a record selected. Anything drawn through
         ' CreateGraphics is lost on the next repaint.

@@ -322,7 +322,7 @@ Partial Public Class frmConfig
     ''' Repaints the motion mask each time the window is activated, because the mask is drawn
     ''' directly on the control and does not survive a repaint.
     ''' </summary>
-    Private Sub frmConfig_Activated(sender As Object, e As EventArgs)
+    Private Sub frmConfig_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Static onSearch As Boolean = False
         ' Refresh repaints at once, so it comes before the mask is drawn; drawing first would let
         ' the repaint wipe the mask.

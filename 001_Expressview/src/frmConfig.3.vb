@@ -7,7 +7,7 @@ Imports System.Threading
 Partial Public Class frmConfig
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strTmp As String
         Dim i As Integer
         Dim ConfPath As String
@@ -100,6 +100,12 @@ Partial Public Class frmConfig
             PicPreview.Width = 358
             PicPreview.Height = 264
 
+            ' Model codes 1 to 54; the built-in names are blank, IPPlugin_IC1.sch supplies them.
+            maxModelList = 53
+            ReDim IC_DeviceModel(maxModelList)
+            ReDim IC_DeviceModels(maxModelList)
+            ReDim IC_PTZModel(maxModelList + 1)
+            ReDim MaskAreaData(767)
             LoadLanguageString()
 
             txtAdmPWD.Text = LoginPWD
@@ -211,6 +217,12 @@ Partial Public Class frmConfig
 
 
             RecordList.CheckBoxes = False
+            ReDim lblHours(23)
+            ReDim lblWeek(6)
+            ReDim shpWeekTime(6, 47)
+            BLOCKS_PER_DAY = 48
+            ReDim chkCam(MaxChannel - 1)
+            ReDim chkCam2(MaxChannel - 1)
             LoadCheckBox()
 
             FinderList.Items.Clear()

@@ -184,8 +184,8 @@ Partial Public Class frmConfig
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As Message)
-        Dim windowsMessage As Integer
-        Dim lparam_high As Integer
+        Dim windowsMessage As Long
+        Dim lparam_high As Long
 
 
         ' WParam carries the channel number. Only messages for channel 64, the one the preview
