@@ -145,6 +145,115 @@ Partial Public Class frmConfig
         End If
     End Sub
 
+    ''' <summary>
+    ''' Loads the clicked camera into the editor: name, record mode (column 6), sensitivity
+    ''' (column 3), mask colour (column 5) and the mask (column 7), then redraws the mask.
+    ''' </summary>
+    Private Sub RecordList_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RecordList.MouseClick
+        Dim tmpStr, cula As String
+        Dim ck As Integer
+
+        If RecordList.SelectedItems.Count <= 0 Then Exit Sub
+        txtCameraName.Text = RecordList.SelectedItems(0).SubItems(1).Text
+        Select Case RecordList.SelectedItems(0).SubItems(6).Text
+            Case "0"
+                RBRec0.Checked = True
+            Case "1"
+                RBRec1.Checked = True
+            Case "2"
+                RBRec2.Checked = True
+        End Select
+        TrackBar1.Value = RecordList.SelectedItems(0).SubItems(3).Text
+        labSenval.Text = TrackBar1.Value
+        ' The colour is kept as an OLE colour (&HBBGGRR), so "&H33CCFF" is the swatch's default.
+        labColor.BackColor = ColorTranslator.FromOle(CInt(RecordList.SelectedItems(0).SubItems(5).Text))
+        ' Each mask character holds four cells, lowest bit first, decoded as frmMain decodes dev_mask.
+        tmpStr = RecordList.SelectedItems(0).SubItems(7).Text
+        For c2 As Integer = 0 To Len(tmpStr) - 1
+            cula = UCase(Mid(tmpStr, c2 + 1, 1))
+            ck = Asc(cula) - 65
+            If ck >= 0 Then
+                ck = ck + 10
+            Else
+                ck = CInt(cula)
+            End If
+            MaskAreaData(c2 * 4 + 0) = (ck And 1) <> 0
+            MaskAreaData(c2 * 4 + 1) = (ck And 2) <> 0
+            MaskAreaData(c2 * 4 + 2) = (ck And 4) <> 0
+            MaskAreaData(c2 * 4 + 3) = (ck And 8) <> 0
+        Next
+        DrawMask(New Pen(Color.FromArgb(labColor.BackColor.R, labColor.BackColor.G, labColor.BackColor.B)))
+    End Sub
+
+    Private Sub RecordList_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles RecordList.ColumnWidthChanging
+        ' Zero-width columns hold the colour, mode code and mask, so they can't be dragged open.
+        If RecordList.Columns(e.ColumnIndex).Width = 0 Then
+            e.Cancel = True
+            e.NewWidth = RecordList.Columns(e.ColumnIndex).Width
+        End If
+    End Sub
+
+    Private Sub RBRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RBRec0.Click, RBRec1.Click, RBRec2.Click
+        If RecordList.SelectedItems.Count > 0 Then SetRecMode(RecordList.SelectedItems(0))
+    End Sub
+
+    Private Sub cmdApplyRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdApplyRec.Click
+        If RecordList.SelectedItems.Count > 0 Then
+            For Each item As ListViewItem In RecordList.Items
+                SetRecMode(item)
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes the checked record mode into a row: the text in column 2 and the code "0", "1" or "2"
+    ''' in column 6, as the form maps dev_rm when it loads.
+    ''' </summary>
+    Private Sub SetRecMode(ByVal item As ListViewItem)
+        If RBRec0.Checked Then
+            item.SubItems(2).Text = GL("IDS_OPTS_UI_RECORDMODE1", "Monitor only, not record")
+            item.SubItems(6).Text = "0"
+        ElseIf RBRec1.Checked Then
+            item.SubItems(2).Text = GL("IDS_OPTS_UI_RECORDMODE2", "Round-The-Clock")
+            item.SubItems(6).Text = "1"
+        ElseIf RBRec2.Checked Then
+            item.SubItems(2).Text = GL("IDS_OPTS_UI_RECORDMODE3", "Motion Detection")
+            item.SubItems(6).Text = "2"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Copies the slider's sensitivity and the selected camera's colour and mask to every camera.
+    ''' </summary>
+    Private Sub cmdApplyMotion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdApplyMotion.Click
+        If RecordList.SelectedItems.Count > 0 Then
+            Dim src As ListViewItem = RecordList.SelectedItems(0)
+            For Each item As ListViewItem In RecordList.Items
+                item.SubItems(3).Text = TrackBar1.Value
+                item.SubItems(4).Text = src.SubItems(4).Text
+                item.SubItems(5).Text = src.SubItems(5).Text
+                item.SubItems(7).Text = src.SubItems(7).Text
+            Next
+        End If
+    End Sub
+
+    Private Sub labColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles labColor.Click
+        ColorDialog1.Color = labColor.BackColor
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
+            labColor.BackColor = ColorDialog1.Color
+            If RecordList.SelectedItems.Count > 0 Then RecordList.SelectedItems(0).SubItems(5).Text = "&H" & Hex(ColorTranslator.ToOle(labColor.BackColor))
+            DrawMask(New Pen(Color.FromArgb(labColor.BackColor.R, labColor.BackColor.G, labColor.BackColor.B)))
+        End If
+    End Sub
+
+    Private Sub picMaskView_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picMaskView.MouseDown
+        ' The shape starts empty at the pointer, so a click without a drag marks the one cell under it.
+        m_bMouseDown = True
+        theMaskStartX = e.Location.X
+        theMaskStartY = e.Location.Y
+        shpMaskOP.SetBounds(theMaskStartX, theMaskStartY, 0, 0)
+    End Sub
+
     Private Sub cmdPreView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPreView.Click
         Dim iRet As Integer
         Dim theStreamtype As Integer
