@@ -274,6 +274,10 @@ Partial Public Class frmConfig
             txtLoginPwd.Text = DeCrypt(IniFile.ReadIni(ConfPath, "Host", "AutoLoginPasswd"))
             chkFullScreen.Checked = IIf(IniFile.ReadIni(ConfPath, "Host", "AutoLoginFullScreen") = "1", True, False)
 
+            ' The camera search is sent here; without the key it is broadcast.
+            SearchAddr = IniFile.ReadIni(ConfPath, "Host", "SearchAddr")
+            If SearchAddr = "" Then SearchAddr = "255.255.255.255"
+
             txtScanTime.Text = IniFile.ReadIni(ConfPath, "Host", "Scan")
             If txtScanTime.Text = "" Then txtScanTime.Text = "3"
 

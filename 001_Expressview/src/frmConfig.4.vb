@@ -257,7 +257,7 @@ Partial Public Class frmConfig
         ' port.
         sclient = New UdpClient()
         sclient.EnableBroadcast = True
-        Dim addr As IPAddress = IPAddress.Parse("255.255.255.255")
+        Dim addr As IPAddress = IPAddress.Parse(SearchAddr)
 
         Dim sender As New IPEndPoint(addr, 63096)
         sclient.EnableBroadcast = True
@@ -345,7 +345,7 @@ Partial Public Class frmConfig
 
         sclient = New UdpClient()
         sclient.EnableBroadcast = True
-        Dim addr As IPAddress = IPAddress.Parse("255.255.255.255")
+        Dim addr As IPAddress = IPAddress.Parse(SearchAddr)
 
         Dim sender As New IPEndPoint(addr, 63096)
         sclient.EnableBroadcast = True

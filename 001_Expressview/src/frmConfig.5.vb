@@ -22,7 +22,7 @@ Partial Public Class frmConfig
         data(7) = &H0
         sclient = New UdpClient
         sclient.EnableBroadcast = True
-        Dim broadcast As IPAddress = IPAddress.Parse("255.255.255.255")
+        Dim broadcast As IPAddress = IPAddress.Parse(SearchAddr)
         Dim ipep As New IPEndPoint(broadcast, 4416)
         sclient.EnableBroadcast = True
         sclient.Send(data, data.Length, ipep)
@@ -119,7 +119,7 @@ Partial Public Class frmConfig
         data(9) = &HFB
         sclient = New UdpClient
         sclient.EnableBroadcast = True
-        Dim broadcast As IPAddress = IPAddress.Parse("255.255.255.255")
+        Dim broadcast As IPAddress = IPAddress.Parse(SearchAddr)
         Dim ipep As New IPEndPoint(broadcast, 13364)
         sclient.EnableBroadcast = True
         ' UDP broadcasts can be dropped, so the probe is sent three times; duplicate replies are
@@ -224,7 +224,7 @@ Partial Public Class frmConfig
         Me.Cursor = Cursors.WaitCursor
         sclient = New UdpClient
         sclient.EnableBroadcast = True
-        Dim broadcast As IPAddress = IPAddress.Parse("255.255.255.255")
+        Dim broadcast As IPAddress = IPAddress.Parse(SearchAddr)
         Dim ipep As New IPEndPoint(broadcast, 13364)
         sclient.EnableBroadcast = True
         Dim data(9) As Byte

@@ -50,6 +50,7 @@ Partial Public Class frmConfig
     Dim IC_PTZModel() As Integer
     Dim IC_DeviceModels() As String
     Dim frmLoad As Boolean
+    Dim SearchAddr As String
 
 
 #Region "DLL I/O"
