@@ -483,6 +483,34 @@ Partial Public Class frmConfig
 	End Sub
 	
 	''' <summary>
+	''' Adds the period set in the four pickers, in the layout cmdSaveJob_Click parses:
+	''' "yyyy/MM/dd HH:mm - yyyy/MM/dd HH:mm".
+	''' </summary>
+	Private Sub cmdAddPeriod_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddPeriod.Click
+		PeriodList.Items.Add(Format(DTP_BD1.Value, "yyyy/MM/dd") & " " & Format(DTP_BT1.Value, "HH:mm") & " - " & Format(DTP_ED1.Value, "yyyy/MM/dd") & " " & Format(DTP_ET1.Value, "HH:mm"))
+	End Sub
+	
+	Private Sub cmdRemovePeriod_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemovePeriod.Click
+		If PeriodList.SelectedIndex >= 0 Then PeriodList.Items.RemoveAt(PeriodList.SelectedIndex)
+	End Sub
+	
+	''' <summary>
+	''' Removes the selected job, numbers the rest again from 1 in column 0 and closes the editor
+	''' that was showing it.
+	''' </summary>
+	Private Sub cmdRemoveJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveJob.Click
+		If JobList.SelectedItems.Count > 0 Then
+			JobList.Items.RemoveAt(JobList.SelectedItems(0).Index)
+			For iLoop As Integer = 0 To JobList.Items.Count - 1
+				JobList.Items(iLoop).Text = CStr(iLoop + 1)
+			Next 
+			GrpSchedule.Visible = False
+			cmdSaveJob.Visible = False
+			cmdRemoveJob.Enabled = False
+		End If
+	End Sub
+	
+	''' <summary>
 	''' Only digits and control characters such as Backspace get through; the same rule is used by
 	''' the number-only fields below.
 	''' </summary>
