@@ -142,7 +142,7 @@ Public Class frmPlayback
                             tmpvalue = IniFile.ReadIni(tmppath, "U" & i, "RCAM" & tmpi + 1)
                             If tmpvalue <> "" Then
                                 For tmpj = 0 To 15
-                                    If (CInt(tmpvalue) And 2 ^ tmpj) = 2 ^ tmpj Then
+                                    If ((CLng(tmpvalue) >> (tmpj + tmpi * 16)) And 1) = 1 Then
                                         UCam(tmpj + (tmpi * 16)) = True
                                     Else
                                         UCam(tmpj + (tmpi * 16)) = False
@@ -163,7 +163,7 @@ Public Class frmPlayback
         End If
         If Me.Width <> 1024 Then Me.Width = 1024
         If Me.Height <> 768 Then Me.Height = 768
-        imgpath = Application.StartupPath & "\themePB\"
+        imgpath = Application.StartupPath & "/themePB/"
         If Not My.Computer.FileSystem.DirectoryExists(imgpath) Then
             MsgBox("The UI load failed, application will close now.", MsgBoxStyle.Critical)
             End
@@ -486,11 +486,11 @@ Public Class frmPlayback
     End Sub
     Private Sub cmdImageprocess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImageprocess.Click
         PBSnapshotFile = "PB" & Format(Now, "yyyyMMddhhmmss") & ".JPG"
-        SnapshotPath = Application.StartupPath & "\Snapshot"
+        SnapshotPath = Application.StartupPath & "/Snapshot"
         If Not My.Computer.FileSystem.DirectoryExists(SnapshotPath) Then
             My.Computer.FileSystem.CreateDirectory(SnapshotPath)
         End If
-        SaveImage(CaptureScreen(sx, sy), SnapshotPath & "\" & PBSnapshotFile, Imaging.ImageFormat.Jpeg)
+        SaveImage(CaptureScreen(sx, sy), SnapshotPath & "/" & PBSnapshotFile, Imaging.ImageFormat.Jpeg)
         Dim frmPBSnapshot As New frmPBSnapshot
         frmPBSnapshot.Owner = Me
         frmPBSnapshot.ShowDialog()
