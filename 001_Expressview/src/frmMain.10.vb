@@ -7,10 +7,10 @@ Partial Public Class frmMain
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' WParam carries the channel index for most messages. For the schedule messages the
-        ' channel comes from LParam and WParam carries the schedule mode instead. CInt throws
-        ' OverflowException if either value is outside the Integer range.
-        Dim nn As Integer = CInt(m.WParam.ToInt64())
-        Dim lParamNow As Integer = CInt(m.LParam.ToInt64())
+        ' channel comes from LParam and WParam carries the schedule mode instead. Both are read as
+        ' Long: other window messages carry values outside the Integer range.
+        Dim nn As Long = m.WParam.ToInt64()
+        Dim lParamNow As Long = m.LParam.ToInt64()
         Dim ss As String
 
         ' This message gets no handling of its own and goes straight to the base handler.
