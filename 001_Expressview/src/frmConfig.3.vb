@@ -328,10 +328,11 @@ Partial Public Class frmConfig
                 For i = 0 To intCount - 1
                     Try
                         locx = IniFile.ReadIni(ConfPath, "Location", "Path" & i)
-                        ' The drive root is the text up to and including the first colon. A path
-                        ' without a colon makes GetDriveInfo fail, and that path is skipped by the
-                        ' Catch.
+                        ' The drive root is the text up to and including the first colon; a path
+                        ' without one (Mono) names its own volume. A drive that can't be read is
+                        ' skipped by the Catch.
                         RecLoc = Mid(locx, 1, InStr(locx, ":"))
+                        If RecLoc = "" Then RecLoc = locx
                         driveX = My.Computer.FileSystem.GetDriveInfo(RecLoc)
                         ' Bytes are converted to whole GB, and CInt rounds. For example,
                         ' 53,687,091,200 bytes / 1024 / 1024 / 1024 = 50.

@@ -20,8 +20,10 @@ Partial Public Class frmMain
             Exit Function
         End If
         Try
-            ' Keeps everything up to and including the first colon, e.g. "D:\Rec" gives "D:".
+            ' Keeps everything up to and including the first colon, e.g. "D:\Rec" gives "D:"; a
+            ' path without one (Mono) names its own volume.
             mDriveLetter = Mid$(sPath, 1, InStr(sPath, ":"))
+            If mDriveLetter = "" Then mDriveLetter = sPath
 
             Dim DI As IO.DriveInfo = My.Computer.FileSystem.GetDriveInfo(mDriveLetter)
             Dim drivespace As Long = DI.TotalFreeSpace
