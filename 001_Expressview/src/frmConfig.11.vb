@@ -120,6 +120,64 @@ Partial Public Class frmConfig
 
     End Sub
 
+    ''' <summary>
+    ''' Loads the clicked location into the editor; column 3 is the safe space with " MB" after it.
+    ''' </summary>
+    Private Sub PathList_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PathList.MouseClick
+        If PathList.SelectedItems.Count > 0 Then
+            txtRecPath.Text = PathList.SelectedItems(0).SubItems(0).Text
+            txtSafeSpace.Text = Mid(PathList.SelectedItems(0).SubItems(3).Text, 1, InStr(PathList.SelectedItems(0).SubItems(3).Text, " MB") - 1)
+            cmdRemoveLoc.Enabled = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A path already listed gets the new safe space; any other is added with its drive's free and
+    ''' total space, laid out as frmConfig_Load lists the saved ones.
+    ''' </summary>
+    Private Sub cmdAddLoc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddLoc.Click
+        Dim RecLoc As String
+        Dim driveX As System.IO.DriveInfo
+        Dim i As Integer
+
+        If txtRecPath.Text = "" Then Exit Sub
+        For i = 0 To PathList.Items.Count - 1
+            If PathList.Items(i).SubItems(0).Text = txtRecPath.Text Then
+                PathList.Items(i).SubItems(3).Text = txtSafeSpace.Text & " MB"
+                Exit Sub
+            End If
+        Next
+        ' A drive that can't be read adds nothing, as a saved path on it is skipped when loading.
+        Try
+            RecLoc = Mid(txtRecPath.Text, 1, InStr(txtRecPath.Text, ":"))
+            If RecLoc = "" Then RecLoc = txtRecPath.Text
+            driveX = My.Computer.FileSystem.GetDriveInfo(RecLoc)
+            Dim freeGB As String = CInt(driveX.TotalFreeSpace / 1024 / 1024 / 1024) & " GB"
+            Dim totalGB As String = CInt(driveX.TotalSize / 1024 / 1024 / 1024) & " GB"
+            i = PathList.Items.Count
+            PathList.Items.Add(txtRecPath.Text)
+            PathList.Items(i).SubItems.Add(freeGB)
+            PathList.Items(i).SubItems.Add(totalGB)
+            PathList.Items(i).SubItems.Add(txtSafeSpace.Text & " MB")
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub cmdRemoveLoc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveLoc.Click
+        If PathList.SelectedItems.Count > 0 Then
+            PathList.Items.RemoveAt(PathList.SelectedItems(0).Index)
+            cmdRemoveLoc.Enabled = False
+        End If
+    End Sub
+
+    Private Sub cmdBrowsePath1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowsePath1.Click
+        If FolderBrowserDialog1.ShowDialog = DialogResult.OK Then txtRecPath.Text = FolderBrowserDialog1.SelectedPath
+    End Sub
+
+    Private Sub cmdBrowsePath2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowsePath2.Click
+        If FolderBrowserDialog1.ShowDialog = DialogResult.OK Then txtSnapshotPath.Text = FolderBrowserDialog1.SelectedPath
+    End Sub
+
     Private Sub txtAttachNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAttachNumber.TextChanged
         ' An empty field is skipped so the user can clear it before typing. Writing "1" raises
         ' this event again, but that value is in range, so it does not loop.
