@@ -178,6 +178,98 @@ Partial Public Class frmConfig
         If FolderBrowserDialog1.ShowDialog = DialogResult.OK Then txtSnapshotPath.Text = FolderBrowserDialog1.SelectedPath
     End Sub
 
+    ''' <summary>
+    ''' Loads the clicked rule into the editor. Column 1 is the 1-based camera number, which the
+    ''' camera combo shows from character 8 of "Camera n".
+    ''' </summary>
+    Private Sub EventList_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles EventList.MouseClick
+        If EventList.SelectedItems.Count > 0 Then
+            cboEventCam.SelectedIndex = -1
+            For i As Integer = 0 To cboEventCam.Items.Count - 1
+                If Mid(Trim(cboEventCam.Items(i)), 8) = EventList.SelectedItems(0).SubItems(1).Text Then
+                    cboEventCam.SelectedIndex = i
+                    Exit For
+                End If
+            Next
+            RBAlarm0.Checked = (EventList.SelectedItems(0).SubItems(2).Text = "on")
+            RBAlarm2.Checked = (EventList.SelectedItems(0).SubItems(3).Text = "on")
+            chkSendMail.Checked = (EventList.SelectedItems(0).SubItems(4).Text = "on")
+            chkPlaySound.Checked = (EventList.SelectedItems(0).SubItems(5).Text <> "")
+            cboWav.SelectedIndex = cboWav.Items.IndexOf(EventList.SelectedItems(0).SubItems(5).Text)
+            txtAlarmRemark.Text = EventList.SelectedItems(0).SubItems(6).Text
+            grpEvent.Visible = True
+            cmdSaveEvent.Visible = True
+            cmdRemoveEvent.Enabled = True
+        End If
+    End Sub
+
+    Private Sub EventList_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles EventList.ColumnWidthChanging
+        If EventList.Columns(e.ColumnIndex).Width = 0 Then
+            e.Cancel = True
+            e.NewWidth = EventList.Columns(e.ColumnIndex).Width
+        End If
+    End Sub
+
+    Private Sub cmdAddEvent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddEvent.Click
+        ' A rule needs a camera with an address to watch.
+        If cboEventCam.Items.Count = 0 Then
+            MsgBox(GL("IDS_OPTS_MSG_DORECORDMODE1", "Add camera/device at first!"), MsgBoxStyle.Information)
+            Return
+        End If
+        EventList.SelectedItems.Clear()
+        cboEventCam.SelectedIndex = 0
+        RBAlarm0.Checked = True
+        chkSendMail.Checked = False
+        chkPlaySound.Checked = False
+        cboWav.SelectedIndex = 0
+        txtAlarmRemark.Text = ""
+        cmdRemoveEvent.Enabled = False
+        grpEvent.Visible = True
+        cmdSaveEvent.Visible = True
+    End Sub
+
+    ''' <summary>
+    ''' Updates the selected rule, or adds one, in the columns cmdOK_Click saves: camera number,
+    ''' "on" for motion, connect and mail, the sound file and the remark.
+    ''' </summary>
+    Private Sub cmdSaveEvent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveEvent.Click
+        Dim itemX As ListViewItem
+
+        If cboEventCam.SelectedIndex < 0 Then Exit Sub
+        If EventList.SelectedItems.Count > 0 Then
+            itemX = EventList.SelectedItems(0)
+        Else
+            itemX = EventList.Items.Add(CStr(EventList.Items.Count + 1))
+            For i As Integer = 1 To 6
+                itemX.SubItems.Add("")
+            Next
+        End If
+        itemX.SubItems(1).Text = Mid(Trim(cboEventCam.Text), 8)
+        itemX.SubItems(2).Text = IIf(RBAlarm0.Checked, "on", "")
+        itemX.SubItems(3).Text = IIf(RBAlarm2.Checked, "on", "")
+        itemX.SubItems(4).Text = IIf(chkSendMail.Checked, "on", "")
+        itemX.SubItems(5).Text = IIf(chkPlaySound.Checked, cboWav.Text, "")
+        itemX.SubItems(6).Text = Trim(txtAlarmRemark.Text)
+        grpEvent.Visible = False
+        cmdSaveEvent.Visible = False
+    End Sub
+
+    Private Sub cmdRemoveEvent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveEvent.Click
+        If EventList.SelectedItems.Count > 0 Then
+            EventList.Items.RemoveAt(EventList.SelectedItems(0).Index)
+            For i As Integer = 0 To EventList.Items.Count - 1
+                EventList.Items(i).Text = CStr(i + 1)
+            Next
+            grpEvent.Visible = False
+            cmdSaveEvent.Visible = False
+            cmdRemoveEvent.Enabled = False
+        End If
+    End Sub
+
+    Private Sub cmdPlaySound_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPlaySound.Click
+        If cboWav.Text <> "" Then My.Computer.Audio.Play(Application.StartupPath & "\media\" & cboWav.Text)
+    End Sub
+
     Private Sub txtAttachNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAttachNumber.TextChanged
         ' An empty field is skipped so the user can clear it before typing. Writing "1" raises
         ' this event again, but that value is in range, so it does not loop.
