@@ -270,6 +270,110 @@ Partial Public Class frmConfig
         If cboWav.Text <> "" Then My.Computer.Audio.Play(Application.StartupPath & "\media\" & cboWav.Text)
     End Sub
 
+    ''' <summary>
+    ''' Loads the clicked user into the editor: password from column 5, rights from the UAF bits
+    ''' frmMain tests (1 record, 2 schedule, 8 playback, 32 multi-camera view, 64 map) in column 4,
+    ''' cameras from "01/03" in column 3.
+    ''' </summary>
+    Private Sub UserList_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles UserList.MouseClick
+        If UserList.SelectedItems.Count > 0 Then
+            Dim uaf As Long = Val(UserList.SelectedItems(0).SubItems(4).Text)
+            txtUserID.Text = UserList.SelectedItems(0).SubItems(0).Text
+            txtUserName.Text = UserList.SelectedItems(0).SubItems(2).Text
+            txtPWD1.Text = UserList.SelectedItems(0).SubItems(5).Text
+            txtPWD2.Text = txtPWD1.Text
+            chkUserRecord.Checked = (uaf And 1) = 1
+            chkUserSchedule.Checked = (uaf And 2) = 2
+            chkUserPlayback.Checked = (uaf And 8) = 8
+            chkUserCamView.Checked = (uaf And 32) = 32
+            chkUserEMap.Checked = (uaf And 64) = 64
+            For i As Integer = 0 To MaxChannel - 1
+                chkCam2(i).Checked = False
+            Next
+            For Each c As String In Split(UserList.SelectedItems(0).SubItems(3).Text, "/")
+                If c <> "" Then chkCam2(CInt(c) - 1).Checked = True
+            Next
+            GrpUserInfo.Visible = True
+            cmdRemoveUser.Enabled = True
+        End If
+    End Sub
+
+    Private Sub UserList_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles UserList.ColumnWidthChanging
+        If UserList.Columns(e.ColumnIndex).Width = 0 Then
+            e.Cancel = True
+            e.NewWidth = UserList.Columns(e.ColumnIndex).Width
+        End If
+    End Sub
+
+    Private Sub cmdAddUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddUser.Click
+        UserList.SelectedItems.Clear()
+        txtUserID.Text = ""
+        txtUserName.Text = ""
+        txtPWD1.Text = ""
+        txtPWD2.Text = ""
+        chkUserRecord.Checked = False
+        chkUserSchedule.Checked = False
+        chkUserPlayback.Checked = False
+        chkUserCamView.Checked = False
+        chkUserEMap.Checked = False
+        For i As Integer = 0 To MaxChannel - 1
+            chkCam2(i).Checked = False
+        Next
+        cmdRemoveUser.Enabled = False
+        GrpUserInfo.Visible = True
+    End Sub
+
+    ''' <summary>
+    ''' Updates the selected user, or adds one, in the columns cmdOK_Click saves. Passwords are
+    ''' compared and kept trimmed, as the login compares them.
+    ''' </summary>
+    Private Sub cmdSaveUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveUser.Click
+        Dim itemX As ListViewItem
+        Dim strCams As String = ""
+        Dim uaf As Integer = 0
+
+        If Trim(txtUserID.Text) = "" Then
+            txtUserID.Focus()
+            Exit Sub
+        End If
+        If Not Trim(txtPWD1.Text) = Trim(txtPWD2.Text) Then
+            MsgBox(GL("IDS_COM_UI_PWD2", "Confirm Password"), MsgBoxStyle.Information)
+            txtPWD2.Focus()
+            Exit Sub
+        End If
+        If chkUserRecord.Checked Then uaf += 1
+        If chkUserSchedule.Checked Then uaf += 2
+        If chkUserPlayback.Checked Then uaf += 8
+        If chkUserCamView.Checked Then uaf += 32
+        If chkUserEMap.Checked Then uaf += 64
+        For i As Integer = 0 To MaxChannel - 1
+            If chkCam2(i).Checked Then strCams = strCams & IIf(Len(strCams) > 0, "/", "") & Format(i + 1, "00")
+        Next
+        If UserList.SelectedItems.Count > 0 Then
+            itemX = UserList.SelectedItems(0)
+        Else
+            itemX = UserList.Items.Add("")
+            For i As Integer = 1 To 5
+                itemX.SubItems.Add("")
+            Next
+        End If
+        itemX.Text = Trim(txtUserID.Text)
+        itemX.SubItems(1).Text = "********"
+        itemX.SubItems(2).Text = Trim(txtUserName.Text)
+        itemX.SubItems(3).Text = strCams
+        itemX.SubItems(4).Text = CStr(uaf)
+        itemX.SubItems(5).Text = Trim(txtPWD1.Text)
+        GrpUserInfo.Visible = False
+    End Sub
+
+    Private Sub cmdRemoveUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveUser.Click
+        If UserList.SelectedItems.Count > 0 Then
+            UserList.Items.RemoveAt(UserList.SelectedItems(0).Index)
+            GrpUserInfo.Visible = False
+            cmdRemoveUser.Enabled = False
+        End If
+    End Sub
+
     Private Sub txtAttachNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAttachNumber.TextChanged
         ' An empty field is skipped so the user can clear it before typing. Writing "1" raises
         ' this event again, but that value is in range, so it does not loop.
