@@ -475,8 +475,10 @@ L0:
                         End If
                         szT = IniFile.ReadIni(collectIni, "Alarm" & i, "Notify")
                         If szT <> "" Then My.Computer.Audio.Play(Application.StartupPath & "\media\" & szT)
+                        ' A camera can have a rule per condition, so a rule for another condition does
+                        ' not end the search.
+                        Exit For
                     End If
-                    Exit For
                 End If
             Next
         Else
