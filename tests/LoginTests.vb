@@ -1,6 +1,12 @@
 Imports Expressview
 
 Public Class LoginTests
+    Implements IDisposable
+
+    ''' <summary>The main window a login opened is hidden again, so the next test starts alone.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Global.Expressview.My.MyProject.Forms.frmMain.Hide()
+    End Sub
 
     Private ReadOnly DBPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\ExpressViewLite"
 
@@ -88,9 +94,8 @@ Public Class LoginTests
     Public Sub CancelEndsTheProgram()
         Dim p = Process.Start(New ProcessStartInfo("mono", "Expressview.exe") With {.WorkingDirectory = OutDir, .UseShellExecute = False})
         Try
-            Threading.Thread.Sleep(4000)
-            Process.Start("xdotool", "search --sync --onlyvisible --pid " & p.Id & " windowfocus --sync key --delay 100 Tab Tab Tab space").WaitForExit(10000)
-            Assert.True(p.WaitForExit(15000))
+            Process.Start("xdotool", "search --sync --onlyvisible --pid " & p.Id & " --name ^frmLogin$ windowraise mousemove --window %1 251 188 click 1")
+            Assert.True(Pump(Function() p.HasExited, 20000))
         Finally
             If Not p.HasExited Then p.Kill()
         End Try

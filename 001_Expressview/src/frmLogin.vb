@@ -17,8 +17,11 @@ Public Class frmLogin
         labPwd.Text = GL("IDS_COM_UI_PWD", "Password")
         cmdOK.Text = GL("IDS_COM_UI_OK", "OK")
         cmdCancel.Text = GL("IDS_COM_UI_CANCEL", "Cancel")
-        txtID.Text = ""
-        txtPWD.Text = ""
+        ' An auto login waiting on Timer1 keeps the name and password Load filled in.
+        If Timer1.Enabled = False Then
+            txtID.Text = ""
+            txtPWD.Text = ""
+        End If
         txtID.Focus()
     End Sub
 
