@@ -9,7 +9,7 @@ Friend Module Support
     ''' <summary>The output folder: the programs, theme\, media\ and the stand-ins are here.</summary>
     Public ReadOnly OutDir As String = Application.StartupPath
 
-    ''' <summary>Texts of the message boxes shown since the last Clear; each box is closed with OK.</summary>
+    ''' <summary>Texts of the message boxes shown since the last Clear; each box is closed with OK, a Yes/No question with Yes.</summary>
     Public ReadOnly Shown As New List(Of String)
 
     Private WithEvents Answer As New Timer With {.Interval = 50, .Enabled = True}
@@ -18,7 +18,7 @@ Friend Module Support
         For Each f As Form In New ArrayList(Application.OpenForms)
             If f.GetType().Name = "MessageBoxForm" Then
                 Shown.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                f.DialogResult = DialogResult.OK
+                f.DialogResult = If(f.GetType().GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f) = MessageBoxButtons.YesNo, DialogResult.Yes, DialogResult.OK)
             End If
         Next
     End Sub
