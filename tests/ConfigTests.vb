@@ -102,6 +102,45 @@ Friend Module Setup
         Next
     End Sub
 
+    ''' <summary>
+    ''' Removes every camera and saves, so frmMain disconnects them. An admin login comes first: OK
+    ''' saves the login's password as the admin's.
+    ''' </summary>
+    Public Sub Reset()
+        Admin()
+        Configure(Sub(f)
+                      RemoveCameras(f)
+                      f.cmdOK.PerformClick()
+                  End Sub)
+    End Sub
+
+    ''' <summary>Camera i's box on the Schedule tab.</summary>
+    Public Function JobBox(ByVal f As Expressview.frmConfig, ByVal i As Integer) As CheckBox
+        Return f.GrdCameraCheck.Controls(CStr(i))
+    End Function
+
+    ''' <summary>Camera i's box on the Security tab.</summary>
+    Public Function UserBox(ByVal f As Expressview.frmConfig, ByVal i As Integer) As CheckBox
+        Return f.grdCamList.Controls(CStr(i))
+    End Function
+
+    ''' <summary>Adds an event rule on the Event tab for the camera at index cam of its list.</summary>
+    Public Sub AddRule(ByVal f As Expressview.frmConfig, ByVal cam As Integer, ByVal condition As RadioButton, ByVal mail As Boolean, ByVal sound As String, ByVal remark As String)
+        f.TabControl1.SelectedIndex = 4
+        f.cmdAddEvent.PerformClick()
+        f.cboEventCam.SelectedIndex = cam
+        condition.Checked = True
+        f.chkSendMail.Checked = mail
+        f.chkPlaySound.Checked = sound <> ""
+        If sound <> "" Then f.cboWav.SelectedItem = sound
+        f.txtAlarmRemark.Text = remark
+        f.cmdSaveEvent.PerformClick()
+    End Sub
+
+    Public Function Ini(ByVal file As String, ByVal section As String, ParamArray keys As String()) As String()
+        Return keys.Select(Function(k) Expressview.IniFile.ReadIni(file, section, k)).ToArray()
+    End Function
+
 End Module
 
 ''' <summary>
@@ -164,6 +203,7 @@ Public Class ConfigTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Reset()
         Main().Hide()
     End Sub
 
@@ -223,6 +263,282 @@ Public Class ConfigTests
                           Assert.True(Pump(Function() Shown.Contains("Cannot Connect")))
                           Assert.Equal("", CStr(f.cmdPreView.Tag))
                       End Sub)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub CamerasAreEditedEnabledDisabledAndRemoved()
+        Using cam1 As New FakeCamera(18101), cam2 As New FakeCamera(18102), cam3 As New FakeCamera(18103)
+            Configure(Sub(f)
+                          RemoveCameras(f)
+                          AddCamera(f, cam1.Port, "Door")
+                          AddCamera(f, cam2.Port, "Yard")
+                          AddCamera(f, cam3.Port, "")
+                          Pick(f.CameraList, 0)
+                          f.txtCamname.Text = "Lobby"
+                          f.cmdSaveCam.PerformClick()
+                          Assert.Equal({"Lobby", "Lobby"}, {f.CameraList.Items(0).SubItems(1).Text, f.RecordList.Items(0).SubItems(1).Text})
+
+                          f.cmdDisableAll.PerformClick()
+                          For i As Integer = 0 To 2
+                              Assert.False(f.CameraList.Items(i).Checked Or JobBox(f, i).Enabled Or UserBox(f, i).Enabled)
+                          Next
+                          f.cmdEnableAll.PerformClick()
+                          For i As Integer = 0 To 2
+                              Assert.True(f.CameraList.Items(i).Checked And JobBox(f, i).Enabled And UserBox(f, i).Enabled)
+                          Next
+
+                          ' A camera before the last is blanked, so the later ones keep their numbers.
+                          Shown.Clear()
+                          Pick(f.CameraList, 0)
+                          f.cmdRemoveCam.PerformClick()
+                          Assert.Equal({"Remove Camera1 [Lobby] ?"}, Shown)
+                          Assert.Equal({"Camera1", "", "", ""}, Cells(f.CameraList.Items(0)).Take(4))
+                          Assert.False(f.CameraList.Items(0).Checked Or JobBox(f, 0).Visible)
+                          Assert.Equal({"2", "3"}, f.RecordList.Items.Cast(Of ListViewItem)().Select(Function(r) r.Text))
+                          ' The last one goes; one without a name is asked for by its address.
+                          Shown.Clear()
+                          Pick(f.CameraList, 2)
+                          f.cmdRemoveCam.PerformClick()
+                          Assert.Equal({"Remove Camera3 [127.0.0.1:18103] ?"}, Shown)
+                          Assert.Equal(2, f.CameraList.Items.Count)
+                          Assert.Equal({"2"}, f.RecordList.Items.Cast(Of ListViewItem)().Select(Function(r) r.Text))
+                      End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordModeAndMotionMaskAreSetPerCameraAndForAll()
+        Using cam1 As New FakeCamera(18101), cam2 As New FakeCamera(18102)
+            Configure(Sub(f)
+                          RemoveCameras(f)
+                          AddCamera(f, cam1.Port, "Door")
+                          AddCamera(f, cam2.Port, "Yard")
+                          f.TabControl1.SelectedIndex = 1
+                          Dim rows = f.RecordList.Items
+                          Pick(f.RecordList, 0)
+                          f.RBRec0.PerformClick()
+                          Assert.Equal({"Monitor only, not record", "0", "Round-The-Clock", "1"}, {rows(0).SubItems(2).Text, rows(0).SubItems(6).Text, rows(1).SubItems(2).Text, rows(1).SubItems(6).Text})
+                          f.RBRec2.PerformClick()
+                          f.cmdApplyRec.PerformClick()
+                          For Each r As ListViewItem In rows
+                              Assert.Equal({"Motion Detection", "2"}, {r.SubItems(2).Text, r.SubItems(6).Text})
+                          Next
+
+                          ' A drag from (20,20) to (120,80) clears the cells of rows 1-6, columns 1-10 (11 x 12 px each).
+                          f.cmdRemoveMask.PerformClick()
+                          Mouse(f.picMaskView, "OnMouseDown", 20, 20)
+                          Mouse(f.picMaskView, "OnMouseMove", 120, 80)
+                          Mouse(f.picMaskView, "OnMouseUp", 120, 80)
+                          Dim full As New String("F"c, 8)
+                          Assert.Equal(full & String.Concat(Enumerable.Repeat("108FFFFF", 6)) & String.Concat(Enumerable.Repeat(full, 17)), rows(0).SubItems(7).Text)
+                          Assert.Equal("Yes", rows(0).SubItems(4).Text)
+                          f.cmdResetMask.PerformClick()
+                          Assert.Equal({"No", Expressview.FStr}, {rows(0).SubItems(4).Text, rows(0).SubItems(7).Text})
+                          Mouse(f.picMaskView, "OnMouseDown", 20, 20)
+                          Mouse(f.picMaskView, "OnMouseUp", 20, 20)
+
+                          PickColour(f.labColor)
+                          Assert.NotEqual("&H33CCFF", rows(0).SubItems(5).Text)
+                          Assert.Equal("&H" & Hex(Drawing.ColorTranslator.ToOle(f.labColor.BackColor)), rows(0).SubItems(5).Text)
+                          f.TrackBar1.Value = 3
+                          f.cmdApplyMotion.PerformClick()
+                          For Each r As ListViewItem In rows
+                              Assert.Equal({"3", "Yes", rows(0).SubItems(5).Text, rows(0).SubItems(7).Text}, {r.SubItems(3).Text, r.SubItems(4).Text, r.SubItems(5).Text, r.SubItems(7).Text})
+                          Next
+                      End Sub)
+        End Using
+    End Sub
+
+    ''' <summary>Clicks the label, and in the colour dialog it opens the first swatch, then OK.</summary>
+    Private Sub PickColour(ByVal label As Label)
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible And x.Text = "Color")
+                                   If d Is Nothing Then Return
+                                   t.Stop()
+                                   Dim swatch = d.Controls.Cast(Of Control)().First(Function(c) c.GetType().Name = "BaseColorControl").Controls(0)
+                                   Mouse(swatch, "OnMouseDown", 5, 5)
+                                   Mouse(swatch, "OnMouseUp", 5, 5)
+                                   Raise(swatch, "OnClick", EventArgs.Empty)
+                                   d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                               End Sub
+            t.Start()
+            Raise(label, "OnClick", EventArgs.Empty)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OkSavesTheCamerasAndMainReconnectsTheChangedOnes()
+        Using cam1 As New FakeCamera(18101), cam2 As New FakeCamera(18102), cam3 As New FakeCamera(18103)
+            Configure(Sub(f)
+                          RemoveCameras(f)
+                          AddCamera(f, cam1.Port, "Door")
+                          AddCamera(f, cam2.Port, "Yard")
+                          f.cmdOK.PerformClick()
+                      End Sub)
+            Dim file = Saved(".ini")
+            Assert.Equal("2", Expressview.IniFile.ReadIni(file, "Camera", "Count"))
+            For i As Integer = 0 To 1
+                Assert.Equal({{"Door", "Yard"}(i), "127.0.0.1", CStr(18101 + i), "554", "1", "1", "5", "&H33CCFF", Expressview.FStr},
+                             Ini(file, "C" & i, "Name", "IPAddr", "Port", "RTSPPort", "Enable", "RM", "Sense", "MaskColor", "Mask"))
+                Assert.Equal({"admin", "", "TESTCAM-CS"}, Ini(file, "C" & i, "UWord", "PWord", "ServerType").Select(Function(s) Expressview.DeCrypt(s)))
+            Next
+            Assert.True(Pump(Function() cam1.Connects = 1 And cam2.Connects = 1))
+
+            ' Camera 2 moves to another port: only it is connected again.
+            Configure(Sub(f)
+                          Pick(f.CameraList, 1)
+                          f.txtWeb.Text = CStr(cam3.Port)
+                          f.cmdSaveCam.PerformClick()
+                          f.cmdOK.PerformClick()
+                      End Sub)
+            Assert.Equal(CStr(cam3.Port), Expressview.IniFile.ReadIni(file, "C1", "Port"))
+            Assert.True(Pump(Function() cam3.Connects = 1))
+            Assert.Equal({1, 1}, {cam1.Connects, cam2.Connects})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancelSavesNothing()
+        Using cam As New FakeCamera(18104)
+            Dim before = Directory.GetFiles(DBPath).ToDictionary(Function(p) p, Function(p) File.ReadAllText(p))
+            Configure(Sub(f)
+                          AddCamera(f, cam.Port, "Gate")
+                          f.txtHostName.Text = "Changed"
+                          f.cmdCancel.PerformClick()
+                      End Sub)
+            Assert.False(Expressview.ConfigSave)
+            Assert.Equal(before, Directory.GetFiles(DBPath).ToDictionary(Function(p) p, Function(p) File.ReadAllText(p)))
+            Assert.False(Pump(Function() cam.Connects > 0, 1000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LocationsAreAddedModifiedRemovedAndSaved()
+        Configure(Sub(f)
+                      f.TabControl1.SelectedIndex = 2
+                      While f.PathList.Items.Count > 0
+                          Pick(f.PathList, 0)
+                          f.cmdRemoveLoc.PerformClick()
+                      End While
+                      For Each name As String In {"rec1", "rec2"}
+                          Directory.CreateDirectory(DBPath & "\" & name)
+                          ' The path box takes no typing; Browse fills it, as here.
+                          f.txtRecPath.Text = DBPath & "\" & name
+                          f.txtSafeSpace.Text = "500"
+                          f.cmdAddLoc.PerformClick()
+                      Next
+                      Dim row = Cells(f.PathList.Items(0))
+                      Assert.Equal(DBPath & "\rec1", row(0))
+                      Assert.Matches("^[0-9]+ GB$", row(1))
+                      Assert.Matches("^[0-9]+ GB$", row(2))
+                      Assert.Equal("500 MB", row(3))
+                      Pick(f.PathList, 0)
+                      Assert.Equal("500", f.txtSafeSpace.Text)
+                      f.txtSafeSpace.Text = "700"
+                      f.cmdAddLoc.PerformClick()
+                      Assert.Equal({"700 MB", "500 MB"}, f.PathList.Items.Cast(Of ListViewItem)().Select(Function(r) r.SubItems(3).Text))
+                      Pick(f.PathList, 1)
+                      f.cmdRemoveLoc.PerformClick()
+                      Assert.Equal(1, f.PathList.Items.Count)
+                      f.cmdOK.PerformClick()
+                  End Sub)
+        Assert.Equal({"1", DBPath & "\rec1", "700"}, Ini(Saved(".ini"), "Location", "Count", "Path0", "SafeSpace0"))
+    End Sub
+
+    <Fact>
+    Public Sub EventRulesAndMailSettingsAreSaved()
+        Using cam1 As New FakeCamera(18101), cam2 As New FakeCamera(18102)
+            Configure(Sub(f)
+                          RemoveCameras(f)
+                          AddCamera(f, cam1.Port, "Door")
+                          AddCamera(f, cam2.Port, "Yard")
+                          f.TabControl1.SelectedIndex = 4
+                          While f.EventList.Items.Count > 0
+                              Pick(f.EventList, 0)
+                              f.cmdRemoveEvent.PerformClick()
+                          End While
+                          AddRule(f, 0, f.RBAlarm0, True, "ding.wav", "Front")
+                          AddRule(f, 1, f.RBAlarm2, False, "", "Gone")
+                          AddRule(f, 1, f.RBAlarm0, False, "", "Spare")
+                          Pick(f.EventList, 0)
+                          f.txtAlarmRemark.Text = "Porch"
+                          f.cmdSaveEvent.PerformClick()
+                          Pick(f.EventList, 1)
+                          f.cmdRemoveEvent.PerformClick()
+                          Assert.Equal({"1", "1", "on", "", "on", "ding.wav", "Porch"}, Cells(f.EventList.Items(0)))
+                          Assert.Equal({"2", "2", "on", "", "", "", "Spare"}, Cells(f.EventList.Items(1)))
+
+                          f.TabControl1.SelectedIndex = 2
+                          f.txtSMTPServer.Text = "127.0.0.1"
+                          f.txtSMTPPort.Text = "18250"
+                          f.txtSender.Text = "camera@localhost"
+                          f.txtReceiver.Text = "guard@localhost"
+                          f.txtSMTPUser.Text = "guard"
+                          f.txtSMTPPwd.Text = "secret"
+                          f.txtSubject.Text = "Alarm"
+                          f.cmdOK.PerformClick()
+                      End Sub)
+            Dim alarms = DBPath & "\Alarm.ini"
+            Assert.Equal("2", Expressview.IniFile.ReadIni(alarms, "Alarm", "Count"))
+            Assert.Equal({"0", "1000000", "1", "ding.wav", "Porch"}, Ini(alarms, "Alarm0", "CamIndex", "Cond", "Send", "Notify", "Remark"))
+            Assert.Equal({"1", "1000000", "0", "", "Spare"}, Ini(alarms, "Alarm1", "CamIndex", "Cond", "Send", "Notify", "Remark"))
+            Dim smt = Saved(".smt")
+            Assert.Equal({"127.0.0.1", "18250", "camera@localhost", "guard@localhost"}, Ini(smt, "URL", "Server", "Port", "Send", "Recv"))
+            Assert.Equal({"guard", "Alarm"}, {Expressview.IniFile.ReadIni(smt, "DAT", "UserID"), Expressview.IniFile.ReadIni(smt, "TXT", "Subject")})
+            Dim pwd = Expressview.IniFile.ReadIni(smt, "DAT", "Password")
+            Assert.NotEqual("secret", pwd)
+            Assert.Equal("secret", Expressview.DeCrypt(pwd))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UsersAreSavedAndLogInWithOnlyTheirRightsAndCameras()
+        Using cam1 As New FakeCamera(18101), cam2 As New FakeCamera(18102)
+            Configure(Sub(f)
+                          RemoveCameras(f)
+                          AddCamera(f, cam1.Port, "Door")
+                          AddCamera(f, cam2.Port, "Yard")
+                          f.TabControl1.SelectedIndex = 5
+                          While f.UserList.Items.Count > 0
+                              Pick(f.UserList, 0)
+                              f.cmdRemoveUser.PerformClick()
+                          End While
+                          f.cmdAddUser.PerformClick()
+                          f.txtUserID.Text = "carol"
+                          f.txtUserName.Text = "Carol"
+                          f.txtPWD1.Text = "pw1"
+                          f.txtPWD2.Text = "pw2"
+                          f.chkUserRecord.Checked = True
+                          f.chkUserPlayback.Checked = True
+                          UserBox(f, 1).Checked = True
+                          Shown.Clear()
+                          f.cmdSaveUser.PerformClick()
+                          Assert.Equal({"Confirm Password"}, Shown)
+                          Assert.Equal(0, f.UserList.Items.Count)
+                          f.txtPWD2.Text = "pw1"
+                          f.cmdSaveUser.PerformClick()
+                          f.cmdAddUser.PerformClick()
+                          f.txtUserID.Text = "dave"
+                          f.cmdSaveUser.PerformClick()
+                          Pick(f.UserList, 1)
+                          f.cmdRemoveUser.PerformClick()
+                          Pick(f.UserList, 0)
+                          Assert.True(f.chkUserRecord.Checked And f.chkUserPlayback.Checked And UserBox(f, 1).Checked And Not UserBox(f, 0).Checked)
+                          f.chkUserEMap.Checked = True
+                          f.cmdSaveUser.PerformClick()
+                          Assert.Equal({"carol", "********", "Carol", "02", "73", "pw1"}, Cells(f.UserList.Items(0)))
+                          f.cmdOK.PerformClick()
+                      End Sub)
+            Dim usr = DBPath & "\udat.usr"
+            Assert.Equal("1", Expressview.IniFile.ReadIni(usr, "User", "Count"))
+            Assert.Equal({"carol", "Carol", "73", "2", "0", "0", "0"}, Ini(usr, "U0", "UID", "UName", "UAF", "RCAM1", "RCAM2", "RCAM3", "RCAM4"))
+            Assert.Equal("pw1", Expressview.DeCrypt(Expressview.IniFile.ReadIni(usr, "U0", "UPWD")))
+
+            LogIn("carol", "pw1")
+            Assert.Equal({"carol", "73"}, {Expressview.LoginID, Expressview.LoginUAF})
+            Assert.Equal({False, True, False}, Expressview.UCam.Take(3))
+            Assert.Equal({"2"}, Main().cboCamera.Items.Cast(Of Object)().Select(Function(c) CStr(c)))
         End Using
     End Sub
 
