@@ -43,18 +43,21 @@ static void find_post(void)
 		fprintf(stderr, "bridge: no Bridge.WindowMessage.Post in %s\n", path);
 }
 
-/* Callable from any thread: a thread the runtime does not know is attached for the call only. */
+/* Not in the public headers: the pair the runtime's own native-to-managed wrappers use. A thread the
+ * runtime does not know stays attached, and between calls every thread is left in the state in which a
+ * garbage collection goes on without it (an attach and detach per call deadlocked with collections). */
+void *mono_threads_attach_coop(MonoDomain *domain, void **dummy);
+void mono_threads_detach_coop(void *cookie, void **dummy);
+
+/* Callable from any thread, the runtime's own included (from inside a P/Invoke). */
 void bridge_post(int hwnd, int msg, int wparam, int lparam)
 {
 	void *args[4] = { &hwnd, &msg, &wparam, &lparam };
 	MonoObject *exc = NULL;
-	MonoThread *attached = NULL;
+	void *dummy, *cookie = mono_threads_attach_coop(mono_get_root_domain(), &dummy);
 
-	if (!mono_domain_get())
-		attached = mono_thread_attach(mono_get_root_domain());
 	pthread_once(&once, find_post);
 	if (post)
 		mono_runtime_invoke(post, NULL, args, &exc);
-	if (attached)
-		mono_thread_detach(attached);
+	mono_threads_detach_coop(cookie, &dummy);
 }
