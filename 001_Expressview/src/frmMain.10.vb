@@ -233,12 +233,13 @@ Partial Public Class frmMain
                         Dim rec_animate As Integer = 1
                         Dim filename As String = (GetRecFilename(lParamNow))
                         Dim ret As Integer = VBeginRecord(lParamNow, filename, 100, rec_format, 30, rec_animate)
+                        dev_recfile(lParamNow) = filename
                     End If
                 End If
 
             End If
         ElseIf (m.Msg = 3329) Then
-            If (RecFlag = "Sch") And labRecS(lParamNow).Visible Then    'Scheduler rec time up
+            If (RecFlag = "Sch") And dev_onrec(lParamNow) Then    'Scheduler rec time up
                 labRecS(lParamNow).Visible = False
                 ' A value of -1 marks the channel as having no active schedule. The other branches
                 ' only record when dev_schrm is 0 or more.
