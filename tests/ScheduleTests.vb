@@ -162,7 +162,7 @@ Public Class ScheduleTests
     ''' the next. A period ends on a whole minute at the soonest, so this test waits for that minute
     ''' (under a minute).
     ''' </summary>
-    ''' <summary>Pumps, looking at done only every half second (reading the index allocates, and a collection while a stand-in's thread enters the runtime can stall Mono).</summary>
+    ''' <summary>Pumps, looking at done only every half second: reading the index for a minute on end would load the machine.</summary>
     Private Function Slowly(ByVal done As Func(Of Boolean), ByVal ms As Integer) As Boolean
         Dim until As Date = Now.AddMilliseconds(ms)
         Do Until done() OrElse Now > until
