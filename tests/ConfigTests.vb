@@ -494,12 +494,18 @@ Public Class ConfigTests
 
     <Fact>
     Public Sub UsersAreSavedAndLogInWithOnlyTheirRightsAndCameras()
+        Dim usr = DBPath & "\udat.usr"
+        ' A saved user of cameras 1 and 50 (bits 0 and 49) is listed with them.
+        For Each kv As String() In {({"User", "Count", "1"}), ({"U0", "UID", "bob"}), ({"U0", "RCAM1", "1"}), ({"U0", "RCAM2", "0"}), ({"U0", "RCAM3", "0"}), ({"U0", "RCAM4", CStr(2L ^ 49)})}
+            Expressview.IniFile.WriteIni(usr, kv(0), kv(1), kv(2))
+        Next
         Using cam1 As New FakeCamera(18101), cam2 As New FakeCamera(18102)
             Configure(Sub(f)
                           RemoveCameras(f)
                           AddCamera(f, cam1.Port, "Door")
                           AddCamera(f, cam2.Port, "Yard")
                           f.TabControl1.SelectedIndex = 5
+                          Assert.Equal({"bob", "01/50"}, {f.UserList.Items(0).Text, f.UserList.Items(0).SubItems(3).Text})
                           While f.UserList.Items.Count > 0
                               Pick(f.UserList, 0)
                               f.cmdRemoveUser.PerformClick()
@@ -530,7 +536,6 @@ Public Class ConfigTests
                           Assert.Equal({"carol", "********", "Carol", "02", "73", "pw1"}, Cells(f.UserList.Items(0)))
                           f.cmdOK.PerformClick()
                       End Sub)
-            Dim usr = DBPath & "\udat.usr"
             Assert.Equal("1", Expressview.IniFile.ReadIni(usr, "User", "Count"))
             Assert.Equal({"carol", "Carol", "73", "2", "0", "0", "0"}, Ini(usr, "U0", "UID", "UName", "UAF", "RCAM1", "RCAM2", "RCAM3", "RCAM4"))
             Assert.Equal("pw1", Expressview.DeCrypt(Expressview.IniFile.ReadIni(usr, "U0", "UPWD")))

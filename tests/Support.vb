@@ -14,6 +14,11 @@ Friend Module Support
 
     Private WithEvents Answer As New Timer With {.Interval = 50, .Enabled = True}
 
+    ''' <summary>An exception a window's handler lets through is kept in Shown too: Mono would show it in a dialog that nothing answers.</summary>
+    Sub New()
+        AddHandler Application.ThreadException, Sub(sender, e) Shown.Add(e.Exception.ToString())
+    End Sub
+
     Private Sub Answer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Answer.Tick
         For Each f As Form In New ArrayList(Application.OpenForms)
             If f.GetType().Name = "MessageBoxForm" Then
