@@ -176,7 +176,7 @@ Public Class ScheduleTests
         Pump(Function() Now.Second < 50, 15000)
         Dim from As Date = Now.Date.AddHours(Now.Hour).AddMinutes(Now.Minute)
         Dim till As Date = from.AddMinutes(1)
-        Dim rec = DBPath & "\rec"
+        Dim rec = DBPath & "\sch"
         Dim files = Function(cam As Integer) If(Directory.Exists(rec & "\Cam0" & cam), Directory.GetFiles(rec & "\Cam0" & cam, "*.avi", SearchOption.AllDirectories).Select(Function(p) cam & " " & Path.GetFileName(p.Replace("\", "/"))).ToArray(), New String() {})
         Using cam1 As New FakeCamera(18301), cam2 As New FakeCamera(18302)
             Configure(Sub(f)
@@ -198,17 +198,17 @@ Public Class ScheduleTests
                           f.cmdAddLoc.PerformClick()
                           f.cmdOK.PerformClick()
                       End Sub)
-            Assert.True(Pump(Function() cam1.Connects = 1 And cam2.Connects = 1))
+            Assert.True(Pump(Function() cam1.Connects = 1 And cam2.Connects = 1), "connected")
 
             Raise(Main().cmdSCH, "OnClick", EventArgs.Empty)
             Assert.Equal("Sch", Expressview.RecFlag)
-            Assert.True(Pump(Function() files(1).Length = 1 And files(2).Length = 1))
-            Assert.True(Slowly(Function() Indexed(rec).Contains(files(2)(0)), 70000))
-            Assert.True(Now >= till)
+            Assert.True(Pump(Function() files(1).Length = 1 And files(2).Length = 1), "recording " & String.Join("|", files(1).Concat(files(2))))
+            Assert.True(Slowly(Function() Indexed(rec).Contains(files(2)(0)), 70000), "camera 2 indexed " & String.Join("|", Indexed(rec)))
+            Assert.True(Now >= till, "at its end")
             If till.Minute Mod 30 <> 0 Then Assert.DoesNotContain(files(1)(0), Indexed(rec))
 
             Raise(Main().cmdSCH, "OnClick", EventArgs.Empty)
-            Assert.True(Slowly(Function() Indexed(rec).Contains(files(1)(0)), 5000))
+            Assert.True(Slowly(Function() Indexed(rec).Contains(files(1)(0)), 5000), "camera 1 indexed " & String.Join("|", Indexed(rec)))
             Assert.Equal("", Expressview.RecFlag)
             Pump(Function() False, 1500)
             Assert.Equal({1, 1}, {files(1).Length, files(2).Length})
