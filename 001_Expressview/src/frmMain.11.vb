@@ -186,7 +186,7 @@ Partial Public Class frmMain
         ' started. The executable must sit in the startup folder, and the login ID is passed as
         ' its command line.
         If Not FindProc(LCase(PBName)) Then '判斷exe文件是否運行
-            sPBFileName = Application.StartupPath & "\" & PBName & ".exe"
+            sPBFileName = Application.StartupPath & "/" & PBName & ".exe"
             If My.Computer.FileSystem.FileExists(sPBFileName) Then
                 Process.Start(sPBFileName, LoginID)
             End If
