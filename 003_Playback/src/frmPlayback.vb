@@ -761,6 +761,7 @@ Public Class frmPlayback
         End If
         For i = 0 To 3
             If WMP(i).Visible Then
+                WMP(i).Ctlcontrols.stop()
                 AddHandler WMP(i).PlayStateChange, AddressOf pauseOnFirstFrame1
                 WMP(i).Ctlcontrols.play()
             End If
