@@ -431,6 +431,7 @@ Public Class frmPlayback
                 Playlist(i) = Nothing
                 WMP(i).currentPlaylist.clear()
                 WMP(i).Visible = False
+                PBList(i).Items.Clear()
             End If
         Next
         If WMP1.Visible Then
