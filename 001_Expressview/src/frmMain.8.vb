@@ -442,11 +442,11 @@ Partial Public Class frmMain
             nowIndex = CInt(cboCamera.Text) - 1
         End If
 
-        focusindex = nowIndex
         ' The highlight is cleared before the redraw and set again only after login, so a
         ' logged-out view shows no focus panel.
         pnlCam(focusindex).BackColor = Color.Black
         pnlTitle(focusindex).BackColor = Color.FromArgb(52, 52, 52)
+        focusindex = nowIndex
         DisplayLayout(nowSplit)
         SwitchIcon()
 
