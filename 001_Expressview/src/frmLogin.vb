@@ -36,7 +36,7 @@ Public Class frmLogin
             MsgBox("The UI load failed, application will close now.", MsgBoxStyle.Critical)
             End
         End If
-        DBPath = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\ExpressViewLite"
+        DBPath = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/ExpressViewLite"
         If My.Computer.FileSystem.DirectoryExists(DBPath) = False Then
             My.Computer.FileSystem.CreateDirectory(DBPath)
         End If

@@ -546,11 +546,11 @@ Partial Public Class frmMain
         Try
             SnapshotPath = IniFile.ReadIni(tmpContent, "Host", "LocSnapshot")
         Catch ex9
-            SnapshotPath = DBPath & "\Snapshot"
+            SnapshotPath = DBPath & "/Snapshot"
         End Try
         ' Both a failed read and an empty value fall back to the Snapshot folder under DBPath.
         If (SnapshotPath = "") Then
-            SnapshotPath = DBPath & "\Snapshot"
+            SnapshotPath = DBPath & "/Snapshot"
         End If
 
         ' The folder is created up front so that snapshot saves have a target.

@@ -30,7 +30,7 @@ Public Class frmSnapshot
         Dim s As String
 
         If SnapshotPath = "" Then
-            SnapshotPath = DBPath & "\Snapshot"
+            SnapshotPath = DBPath & "/Snapshot"
         End If
         If Not My.Computer.FileSystem.DirectoryExists(SnapshotPath) Then
             My.Computer.FileSystem.CreateDirectory(SnapshotPath)
