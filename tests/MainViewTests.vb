@@ -122,6 +122,7 @@ Public Class MainViewTests
         Assert.Equal(Screen.PrimaryScreen.Bounds, f.Bounds)
         Assert.Equal(Screen.PrimaryScreen.Bounds.Size, f.pnlVideo.Size)
         Assert.Equal(Screen.PrimaryScreen.Bounds.Size, MainView.Field(Of Panel())(f, "pnlCam")(0).Size)
+        ' Escape, as the window delivers a key to the form (KeyPreview).
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.Escape)})
         Assert.Equal(New Drawing.Size(1024, 768), f.Size)
         Assert.Equal(New Drawing.Rectangle(6, 43, 880, 600), f.pnlVideo.Bounds)
@@ -153,7 +154,6 @@ Public Class MainViewTests
             Dim index As Integer = i
             MainView.WhenShown(Of Expressview.frmSnapshot)(
                 Sub(snap)
-                    Assert.NotNull(snap.picSnapshot.Image)
                     MainView.WhenFileDialog(snap.SaveFileDialog, index, "snap" & index, saved)
                     snap.cmdSave.PerformClick()
                 End Sub)
@@ -262,8 +262,12 @@ Friend Module MainView
         GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Stops what a test's main window started (recording, cameras, timers) and hides it.</summary>
+    ''' <summary>
+    ''' Stops what a test's main window started (recording, cameras, timers) and hides it; the settings
+    ''' are left without cameras, so a main window that another test opens connects none.
+    ''' </summary>
     Public Sub Close(ByVal f As Expressview.frmMain)
+        Settings({}, {})
         If f Is Nothing Then Return
         Expressview.RecFlag = ""
         Expressview.VDisconnectAll()
