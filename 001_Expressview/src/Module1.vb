@@ -508,6 +508,7 @@ L0:
             reader = New StreamReader(receiveStream, encode)
 
             strResult = reader.ReadToEnd
+            myWebResponse.Close()
 
         Catch webex As WebException
             strResult = Nothing
