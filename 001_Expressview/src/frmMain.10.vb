@@ -412,14 +412,14 @@ Partial Public Class frmMain
             dev_dostatus(nn) = dev_dostatus(nn) Or (2 ^ (lParamNow - 1))
             If (focusindex = nn) Then
                 If (cmdDo1.Visible) Then
-                    If ((dev_dostatus(nn) And 1) <> 0) Then
+                    If ((dev_dostatus(nn) And 1) = 0) Then
                         cmdDo1.Image = ImageList3.Images(0)
                     Else
                         cmdDo1.Image = ImageList3.Images(2)
                     End If
                 End If
                 If (cmdDo2.Visible) Then
-                    If ((dev_dostatus(nn) And 2) <> 0) Then
+                    If ((dev_dostatus(nn) And 2) = 0) Then
                         cmdDo2.Image = ImageList3.Images(0)
                     Else
                         cmdDo2.Image = ImageList3.Images(2)
@@ -430,14 +430,14 @@ Partial Public Class frmMain
             dev_dostatus(nn) = dev_dostatus(nn) And ((255 Xor (2 ^ (lParamNow - 1))) And 255)
             If (focusindex = nn) Then
                 If (cmdDo1.Visible) Then
-                    If ((dev_dostatus(nn) And 1) <> 0) Then
+                    If ((dev_dostatus(nn) And 1) = 0) Then
                         cmdDo1.Image = ImageList3.Images(0)
                     Else
                         cmdDo1.Image = ImageList3.Images(2)
                     End If
                 End If
                 If (cmdDo2.Visible) Then
-                    If ((dev_dostatus(nn) And 2) <> 0) Then
+                    If ((dev_dostatus(nn) And 2) = 0) Then
                         cmdDo2.Image = ImageList3.Images(0)
                     Else
                         cmdDo2.Image = ImageList3.Images(2)
