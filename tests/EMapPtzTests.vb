@@ -266,10 +266,11 @@ Public Class EMapPtzTests
         Assert.Equal(Hue(5, False).ToArgb(), Colour(icon.Image))
         Assert.Equal({"5", "1"}, {saved("dir"), saved("cond_vl")})
 
-        ' Live view: the camera alone in the video panel.
+        ' Live view: the map gives way to the camera alone in the video panel.
         Raise(icon, "OnMouseClick", Mouse(MouseButtons.Right, 5, 5))
         f.ShowImageToolStripMenuItem.PerformClick()
         f.ContextMenuStrip3.Close()
+        Assert.False(f.pnlEMAP.Visible)
         Assert.Equal(1, Expressview.nowSplit)
         Assert.Equal(f.pnlVideo.Size, Arr(Of Panel)(f, "pnlCam")(0).Size)
         Assert.True(Arr(Of Panel)(f, "pnlCam")(0).Visible)

@@ -226,6 +226,7 @@ Partial Public Class frmMain
 
         nowSplit = 1
         DisplayLayout(nowSplit)
+        pnlEMAP.Visible = False
     End Sub
     Private Function SnapFile(ByVal CamID As Integer) As String
         SnapFile = ""
