@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Net
-
 ''' <summary>
 ''' E-map, PTZ and digital outputs of the main window, against cameras at 127.0.0.1 whose port is
 ''' a small web server here that asks for Basic credentials and keeps what it was sent.
@@ -75,18 +72,18 @@ Public Class EMapPtzTests
     Private Class Camera
         Implements IDisposable
         Public ReadOnly Seen As New List(Of String)
-        Private Http As HttpListener
+        Private Http As Net.HttpListener
 
         Public Sub Start()
-            Http = New HttpListener
+            Http = New Net.HttpListener
             Http.Prefixes.Add("http://127.0.0.1:" & Port & "/")
             Http.Start()
             Http.BeginGetContext(AddressOf Answer, Http)
         End Sub
 
         Private Sub Answer(ByVal r As IAsyncResult)
-            Dim h = CType(r.AsyncState, HttpListener)
-            Dim c As HttpListenerContext
+            Dim h = CType(r.AsyncState, Net.HttpListener)
+            Dim c As Net.HttpListenerContext
             Try
                 c = h.EndGetContext(r)
                 h.BeginGetContext(AddressOf Answer, h)
@@ -130,19 +127,19 @@ Public Class EMapPtzTests
         End Function
     End Class
 
-    Private Shared Function Hue(ByVal dir As Integer, ByVal lost As Boolean) As Color
-        Return Color.FromArgb(dir * 30, If(lost, 255, 0), 128)
+    Private Shared Function Hue(ByVal dir As Integer, ByVal lost As Boolean) As Drawing.Color
+        Return Drawing.Color.FromArgb(dir * 30, If(lost, 255, 0), 128)
     End Function
 
-    Private Shared Function Solid(ByVal c As Color, Optional ByVal size As Integer = 4) As Bitmap
-        Solid = New Bitmap(size, size)
-        Using g = Graphics.FromImage(Solid)
+    Private Shared Function Solid(ByVal c As Drawing.Color, Optional ByVal size As Integer = 4) As Drawing.Bitmap
+        Solid = New Drawing.Bitmap(size, size)
+        Using g = Drawing.Graphics.FromImage(Solid)
             g.Clear(c)
         End Using
     End Function
 
-    Private Shared Function Colour(ByVal img As Image) As Integer
-        Return CType(img, Bitmap).GetPixel(img.Width \ 2, img.Height \ 2).ToArgb()
+    Private Shared Function Colour(ByVal img As Drawing.Image) As Integer
+        Return CType(img, Drawing.Bitmap).GetPixel(img.Width \ 2, img.Height \ 2).ToArgb()
     End Function
 
     ''' <summary>A private control array of the main window (EMAPCam, pnlCam, picVideo, labConnect ...).</summary>
@@ -216,7 +213,7 @@ Public Class EMapPtzTests
     Public Sub EMapEditsAreSavedAndComeBackAfterARestartWithTheConnectIcons()
         Dim map As String = DBPath & "\" & Application.ProductName & ".map"
         Dim bg As String = DBPath.Replace("\", "/") & "/site.bmp"
-        Solid(Color.Orange).Save(bg, Imaging.ImageFormat.Bmp)
+        Solid(Drawing.Color.Orange).Save(bg, Drawing.Imaging.ImageFormat.Bmp)
         Cam.Start()
         Dim f = Start()
         Dim icon As Label = Arr(Of Label)(f, "EMAPCam")(0)
@@ -245,7 +242,7 @@ Public Class EMapPtzTests
         WhileModal(MapCam(0, 3, True), Sub() f.AddCameraToolStripMenuItem.PerformClick())
         f.ContextMenuStrip2.Close()
         Assert.True(icon.Visible)
-        Assert.Equal(New Point(100, 120), icon.Location)
+        Assert.Equal(New Drawing.Point(100, 120), icon.Location)
         Assert.Equal(Hue(3, False).ToArgb(), Colour(icon.Image))
         Dim saved = Function(key As String) Expressview.IniFile.ReadIni(map, "CAM_01", key)
         Assert.Equal({"1", "3", "1", "0", "100", "120"}, {saved("show"), saved("dir"), saved("cond_vl"), saved("cond_md"), saved("posx"), saved("posy")})
@@ -256,7 +253,7 @@ Public Class EMapPtzTests
         f.ContextMenuStrip3.Close()
         Raise(f.pnlEMAP, "OnMouseMove", Mouse(MouseButtons.None, 200, 150))
         Raise(f.pnlEMAP, "OnMouseClick", Mouse(MouseButtons.Left, 200, 150))
-        Assert.Equal(New Point(200, 150), icon.Location)
+        Assert.Equal(New Drawing.Point(200, 150), icon.Location)
         Assert.Equal({"200", "150"}, {saved("posx"), saved("posy")})
 
         ' Setting: the dialog opens on this camera; it now faces 5.
@@ -283,7 +280,7 @@ Public Class EMapPtzTests
         Assert.True(Pump(Function() Colour(icon.Image) = Hue(5, True).ToArgb(), 20000))
         Raise(f2.cmdEMap, "OnClick", EventArgs.Empty)
         Assert.True(icon.Visible)
-        Assert.Equal(New Point(200, 150), icon.Location)
+        Assert.Equal(New Drawing.Point(200, 150), icon.Location)
         Assert.NotNull(f2.pnlEMAP.BackgroundImage)
         ' The camera is back: its retry connects and the icon is plain again.
         Cam.Start()
@@ -365,7 +362,7 @@ Public Class EMapPtzTests
     <Fact>
     Public Sub DigitalOutputsSwitchAndStateMessagesRepaintTheLamps()
         Dim f = Focused(0)
-        Dim lamp() As Color = {Color.Red, Color.Blue, Color.Lime, Color.Yellow}
+        Dim lamp() As Drawing.Color = {Drawing.Color.Red, Drawing.Color.Blue, Drawing.Color.Lime, Drawing.Color.Yellow}
         For i As Integer = 0 To 3
             f.ImageList2.Images(i) = Solid(lamp(i), 32)
             f.ImageList3.Images(i) = Solid(lamp(i), 32)
@@ -376,23 +373,23 @@ Public Class EMapPtzTests
         For Each d In New PictureBox() {f.cmdDo1, f.cmdDo2}
             Dim n As String = If(d Is f.cmdDo1, "0", "1")
             Assert.Contains(gpio & "Status" & n & "=high cs:pw1", Cam.During(Sub() Raise(d, "OnClick", EventArgs.Empty), gpio & "Status" & n & "=high cs:pw1"))
-            Assert.Equal(Color.Lime.ToArgb(), Colour(d.Image))
+            Assert.Equal(Drawing.Color.Lime.ToArgb(), Colour(d.Image))
             Assert.Contains(gpio & "Status" & n & "=low cs:pw1", Cam.During(Sub() Raise(d, "OnClick", EventArgs.Empty), gpio & "Status" & n & "=low cs:pw1"))
-            Assert.Equal(Color.Red.ToArgb(), Colour(d.Image))
+            Assert.Equal(Drawing.Color.Red.ToArgb(), Colour(d.Image))
         Next
         ' The camera reports output 2 high, then low (1246/1247 through the window-message bridge).
         Expressview.VSetDo(0, 1, 1)
-        Assert.True(Pump(Function() Colour(f.cmdDo2.Image) = Color.Lime.ToArgb()))
-        Assert.Equal(Color.Red.ToArgb(), Colour(f.cmdDo1.Image))
+        Assert.True(Pump(Function() Colour(f.cmdDo2.Image) = Drawing.Color.Lime.ToArgb()))
+        Assert.Equal(Drawing.Color.Red.ToArgb(), Colour(f.cmdDo1.Image))
         Expressview.VSetDo(0, 1, 0)
-        Assert.True(Pump(Function() Colour(f.cmdDo2.Image) = Color.Red.ToArgb()))
+        Assert.True(Pump(Function() Colour(f.cmdDo2.Image) = Drawing.Color.Red.ToArgb()))
         ' Input 2 goes on, then off (1238/1239, sent to the window procedure as Windows does).
         Dim send = Sub(msg As Integer, input As Integer) GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {Message.Create(f.Handle, msg, IntPtr.Zero, New IntPtr(input))})
         send(1238, 2)
-        Assert.Equal(Color.Red.ToArgb(), Colour(f.DI2.Image))
+        Assert.Equal(Drawing.Color.Red.ToArgb(), Colour(f.DI2.Image))
         Assert.Equal(2, Expressview.dev_distatus(0))
         send(1239, 2)
-        Assert.Equal(Color.Yellow.ToArgb(), Colour(f.DI2.Image))
+        Assert.Equal(Drawing.Color.Yellow.ToArgb(), Colour(f.DI2.Image))
         Assert.Equal(0, Expressview.dev_distatus(0))
     End Sub
 
