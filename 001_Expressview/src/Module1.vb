@@ -237,10 +237,14 @@ Module Module1
         Dim i As Integer
         For i = 0 To AllProcess.Length - 1
             proc = AllProcess(i)
-            If LCase(proc.ProcessName) Like Ename Then
-                found = True
-                Exit For
-            End If
+            ' Mono reads a name only when asked: a process that ended since the list was taken throws.
+            Try
+                If LCase(proc.ProcessName) Like Ename Then
+                    found = True
+                    Exit For
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
         Return found
     End Function
