@@ -669,9 +669,9 @@ Partial Public Class frmConfig
                         ' A value of exactly "0" skips all 16 bit tests for that group.
                         If tmpCam <> "0" Then
                             For z = 0 To 15
-                                ' 2 ^ x is a Double, so the masked value is compared for equality
-                                ' rather than tested as a Boolean.
-                                If (CLng(tmpCam) And (2 ^ (z + total1 * 16))) = 2 ^ (z + total1 * 16) Then
+                                ' Shifted rather than masked with 2 ^ x, which overflows a Long at
+                                ' camera 64.
+                                If ((CLng(tmpCam) >> (z + total1 * 16)) And 1) = 1 Then
                                     strCams = strCams & IIf(Len(strCams) > 0, "/" & Format(z + total1 * 16 + 1, "00"), Format(z + total1 * 16 + 1, "00"))
                                 End If
                             Next
