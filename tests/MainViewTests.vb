@@ -214,7 +214,7 @@ Friend Module MainView
 
     ''' <summary>
     ''' A fresh settings file: [Host] lines "Key=Value", the storage location DBPath/rec, and one camera
-    ''' at 127.0.0.1 per port with its record mode.
+    ''' at 127.0.0.1 per port with its record mode and the whole frame as its motion area.
     ''' </summary>
     Public Sub Settings(ByVal ports() As Integer, ByVal modes() As String, ParamArray host() As String)
         Dim ini As String = DBPath & "/" & Application.ProductName & ".ini"
@@ -230,7 +230,7 @@ Friend Module MainView
         For i As Integer = 0 To ports.Length - 1
             For Each kv As String() In {({"Name", "Cam" & i}), ({"IPAddr", "127.0.0.1"}), ({"Port", CStr(ports(i))}), ({"RTSPPort", "554"}),
                                         ({"ServerType", Expressview.EnCrypt("IPC-CS")}), ({"Stream", "0"}), ({"Enable", "1"}),
-                                        ({"RM", modes(i)}), ({"Sense", "5"}), ({"RecAudio", "0"})}
+                                        ({"RM", modes(i)}), ({"Sense", "5"}), ({"RecAudio", "0"}), ({"Mask", New String("0"c, 192)})}
                 Expressview.IniFile.WriteIni(ini, "C" & i, kv(0), kv(1))
             Next
         Next

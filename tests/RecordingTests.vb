@@ -96,7 +96,7 @@ Public Class RecordingTests
 
     <Fact>
     Public Sub MotionModeRecordsWhenTheFrameChanges()
-        ' Motion record mode with the settings' default mask; the camera's picture moves in the
+        ' Motion record mode with the whole frame as motion area; the camera's picture moves in the
         ' first half of each minute.
         MainView.Settings({ListenPort}, {"2"})
         f = MainView.Open()

@@ -68,11 +68,10 @@ Partial Public Class frmMain
                             Application.DoEvents()
                             For j = 0 To dev_height(Camid) - 1 Step PtSize
                                 PerPoint = Int(j / intNd) * 32 + Int(i / intSt)
-                                ' A set cell is in the motion area (the mask FStr, all set, means
-                                ' no mask). Masked cells are skipped but still count in the area
-                                ' divisor below, so the threshold stays relative to the whole
-                                ' frame, not to the unmasked part.
-                                If dev_MaskAreaData(Camid, PerPoint) = True Then
+                                ' Masked cells are skipped but still count in the area divisor
+                                ' below, so the threshold stays relative to the whole frame, not
+                                ' to the unmasked part.
+                                If dev_MaskAreaData(Camid, PerPoint) = False Then
                                     'k1, k2, k3, k4 表對照
                                     k1 = bmp.GetPixel(i, j).R
                                     k2 = tempbmp2(Camid).GetPixel(i, j).R
