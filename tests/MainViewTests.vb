@@ -326,11 +326,16 @@ Friend Module MainView
     Public Sub WhenFileDialog(ByVal d As SaveFileDialog, ByVal index As Integer, ByVal name As String, ByVal saved As List(Of String))
         Dim part = Function(n As String) GetType(FileDialog).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
         Dim tm As New Timer With {.Interval = 100}
+        Dim ticks As Integer = 0
+        ' The file type is chosen first; the name and Save come five ticks later, once the dialog
+        ' has refilled its file list (closing it while it does can deadlock Mono's dialog).
         AddHandler tm.Tick, Sub()
                                 Dim form As Form = GetType(CommonDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
                                 If form Is Nothing OrElse Not form.Visible Then Return
+                                ticks += 1
+                                If ticks = 1 Then CType(part("fileTypeComboBox"), ComboBox).SelectedIndex = index
+                                If ticks < 6 Then Return
                                 tm.Dispose()
-                                CType(part("fileTypeComboBox"), ComboBox).SelectedIndex = index
                                 CType(part("fileNameComboBox"), ComboBox).Text = name
                                 CType(part("openSaveButton"), Button).PerformClick()
                                 saved.Add(d.FileName)
