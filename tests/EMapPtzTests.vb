@@ -48,6 +48,7 @@ Public Class EMapPtzTests
             Expressview.IniFile.WriteIni(Ini, "C" & i, "Enable", "1")
             Expressview.IniFile.WriteIni(Ini, "C" & i, "PTZValue", "1")
             Expressview.IniFile.WriteIni(Ini, "C" & i, "RecAudio", "0")
+            Expressview.IniFile.WriteIni(Ini, "C" & i, "Audio", "0")
         Next
         File.Delete(DBPath & "\" & Application.ProductName & ".map")
     End Sub

@@ -87,14 +87,14 @@ Public Class MainViewTests
             {f.Split32, "0,0,110,150 110,0,110,150 220,0,110,150"},
             {f.Split64, "0,0,110,75 110,0,110,75 220,0,110,75"},
             {f.Split01, "0,0,880,600"}}
-        For Each pick In layouts
-            MainView.Click(pick.Key)
+        For Each arrangement In layouts
+            MainView.Click(arrangement.Key)
             Dim shown As New List(Of String)
             For ch As Integer = 0 To tiles.Length - 1
                 If tiles(ch).Visible Then shown.Add(tiles(ch).Left & "," & tiles(ch).Top & "," & tiles(ch).Width & "," & tiles(ch).Height)
             Next
-            Assert.Equal(pick.Value, String.Join(" ", shown))
-            Assert.True(pick.Key.Enabled)
+            Assert.Equal(arrangement.Value, String.Join(" ", shown))
+            Assert.True(arrangement.Key.Enabled)
         Next
     End Sub
 
@@ -230,7 +230,7 @@ Friend Module MainView
         For i As Integer = 0 To ports.Length - 1
             For Each kv As String() In {({"Name", "Cam" & i}), ({"IPAddr", "127.0.0.1"}), ({"Port", CStr(ports(i))}), ({"RTSPPort", "554"}),
                                         ({"ServerType", Expressview.EnCrypt("IPC-CS")}), ({"Stream", "0"}), ({"Enable", "1"}),
-                                        ({"RM", modes(i)}), ({"Sense", "5"}), ({"RecAudio", "0"}), ({"Mask", New String("0"c, 192)})}
+                                        ({"RM", modes(i)}), ({"Sense", "5"}), ({"RecAudio", "0"}), ({"Audio", "0"}), ({"PTZValue", "0"}), ({"Mask", New String("0"c, 192)})}
                 Expressview.IniFile.WriteIni(ini, "C" & i, kv(0), kv(1))
             Next
         Next
