@@ -174,8 +174,8 @@ Public Class AlarmTests
                               f.cmdRemoveLoc.PerformClick()
                           End While
                           For Each loc As String() In {({"rec", "0"}), ({"rec2", "999999999"})}
-                              Directory.CreateDirectory(DBPath & "\" & loc(0))
-                              f.txtRecPath.Text = DBPath & "\" & loc(0)
+                              Directory.CreateDirectory(Setup.DBPath & "\" & loc(0))
+                              f.txtRecPath.Text = Setup.DBPath & "\" & loc(0)
                               f.txtSafeSpace.Text = loc(1)
                               f.cmdAddLoc.PerformClick()
                           Next

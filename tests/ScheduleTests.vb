@@ -148,7 +148,7 @@ Public Class ScheduleTests
 
     ''' <summary>Recordings indexed in DiskInfo under the given folder: camera number and file name.</summary>
     Private Function Indexed(ByVal folder As String) As String()
-        Dim db As New Expressview.AccessDB(DBPath & "\Expressview.mdb", "")
+        Dim db As New Expressview.AccessDB(Setup.DBPath & "\Expressview.mdb", "")
         Dim found As New List(Of String)
         For Each r As Data.DataRow In db.GetDataTable("select CamID, FileName from DiskInfo").Rows
             If r("FileName").ToString().StartsWith(folder) Then found.Add(r("CamID") & " " & Path.GetFileName(r("FileName").ToString().Replace("\", "/")))
@@ -176,7 +176,7 @@ Public Class ScheduleTests
         Pump(Function() Now.Second < 50, 15000)
         Dim from As Date = Now.Date.AddHours(Now.Hour).AddMinutes(Now.Minute)
         Dim till As Date = from.AddMinutes(1)
-        Dim rec = DBPath & "\rec"
+        Dim rec = Setup.DBPath & "\rec"
         Dim files = Function(cam As Integer) If(Directory.Exists(rec & "\Cam0" & cam), Directory.GetFiles(rec & "\Cam0" & cam, "*.avi", SearchOption.AllDirectories).Select(Function(p) cam & " " & Path.GetFileName(p.Replace("\", "/"))).ToArray(), New String() {})
         Using cam1 As New FakeCamera(18301), cam2 As New FakeCamera(18302)
             Configure(Sub(f)
