@@ -13,7 +13,7 @@ Friend Module Setup
 
     ''' <summary>A file the program keeps in DBPath, named after the product as the program names it.</summary>
     Public Function Saved(ByVal ext As String) As String
-        Return DBPath & "\" & Application.ProductName & ext
+        Return Setup.DBPath & "\" & Application.ProductName & ext
     End Function
 
     ''' <summary>
@@ -21,8 +21,8 @@ Friend Module Setup
     ''' would raise it (Xvfb has none): it enables the record and schedule buttons.
     ''' </summary>
     Public Sub Admin()
-        Directory.CreateDirectory(DBPath)
-        Expressview.IniFile.WriteIni(DBPath & "\ua.bin", "U", "A", Expressview.EnCrypt("pw"))
+        Directory.CreateDirectory(Setup.DBPath)
+        Expressview.IniFile.WriteIni(Setup.DBPath & "\ua.bin", "U", "A", Expressview.EnCrypt("pw"))
         LogIn("admin", "pw")
         Raise(Main(), "OnActivated", EventArgs.Empty)
     End Sub
@@ -401,14 +401,14 @@ Public Class ConfigTests
     <Fact>
     Public Sub CancelSavesNothing()
         Using cam As New FakeCamera(18104)
-            Dim before = Directory.GetFiles(DBPath).ToDictionary(Function(p) p, Function(p) File.ReadAllText(p))
+            Dim before = Directory.GetFiles(Setup.DBPath).ToDictionary(Function(p) p, Function(p) File.ReadAllText(p))
             Configure(Sub(f)
                           AddCamera(f, cam.Port, "Gate")
                           f.txtHostName.Text = "Changed"
                           f.cmdCancel.PerformClick()
                       End Sub)
             Assert.False(Expressview.ConfigSave)
-            Assert.Equal(before, Directory.GetFiles(DBPath).ToDictionary(Function(p) p, Function(p) File.ReadAllText(p)))
+            Assert.Equal(before, Directory.GetFiles(Setup.DBPath).ToDictionary(Function(p) p, Function(p) File.ReadAllText(p)))
             Assert.False(Pump(Function() cam.Connects > 0, 1000))
         End Using
     End Sub
@@ -422,14 +422,14 @@ Public Class ConfigTests
                           f.cmdRemoveLoc.PerformClick()
                       End While
                       For Each name As String In {"rec1", "rec2"}
-                          Directory.CreateDirectory(DBPath & "\" & name)
+                          Directory.CreateDirectory(Setup.DBPath & "\" & name)
                           ' The path box takes no typing; Browse fills it, as here.
-                          f.txtRecPath.Text = DBPath & "\" & name
+                          f.txtRecPath.Text = Setup.DBPath & "\" & name
                           f.txtSafeSpace.Text = "500"
                           f.cmdAddLoc.PerformClick()
                       Next
                       Dim row = Cells(f.PathList.Items(0))
-                      Assert.Equal(DBPath & "\rec1", row(0))
+                      Assert.Equal(Setup.DBPath & "\rec1", row(0))
                       Assert.Matches("^[0-9]+ GB$", row(1))
                       Assert.Matches("^[0-9]+ GB$", row(2))
                       Assert.Equal("500 MB", row(3))
@@ -443,7 +443,7 @@ Public Class ConfigTests
                       Assert.Equal(1, f.PathList.Items.Count)
                       f.cmdOK.PerformClick()
                   End Sub)
-        Assert.Equal({"1", DBPath & "\rec1", "700"}, Ini(Saved(".ini"), "Location", "Count", "Path0", "SafeSpace0"))
+        Assert.Equal({"1", Setup.DBPath & "\rec1", "700"}, Ini(Saved(".ini"), "Location", "Count", "Path0", "SafeSpace0"))
     End Sub
 
     <Fact>
@@ -479,7 +479,7 @@ Public Class ConfigTests
                           f.txtSubject.Text = "Alarm"
                           f.cmdOK.PerformClick()
                       End Sub)
-            Dim alarms = DBPath & "\Alarm.ini"
+            Dim alarms = Setup.DBPath & "\Alarm.ini"
             Assert.Equal("2", Expressview.IniFile.ReadIni(alarms, "Alarm", "Count"))
             Assert.Equal({"0", "1000000", "1", "ding.wav", "Porch"}, Ini(alarms, "Alarm0", "CamIndex", "Cond", "Send", "Notify", "Remark"))
             Assert.Equal({"1", "1000000", "0", "", "Spare"}, Ini(alarms, "Alarm1", "CamIndex", "Cond", "Send", "Notify", "Remark"))
@@ -494,7 +494,7 @@ Public Class ConfigTests
 
     <Fact>
     Public Sub UsersAreSavedAndLogInWithOnlyTheirRightsAndCameras()
-        Dim usr = DBPath & "\udat.usr"
+        Dim usr = Setup.DBPath & "\udat.usr"
         ' A saved user of cameras 1 and 50 (bits 0 and 49) is listed with them.
         For Each kv As String() In {({"User", "Count", "1"}), ({"U0", "UID", "bob"}), ({"U0", "RCAM1", "1"}), ({"U0", "RCAM2", "0"}), ({"U0", "RCAM3", "0"}), ({"U0", "RCAM4", CStr(2L ^ 49)})}
             Expressview.IniFile.WriteIni(usr, kv(0), kv(1), kv(2))

@@ -431,6 +431,7 @@ Public Class frmPlayback
                 Playlist(i) = Nothing
                 WMP(i).currentPlaylist.clear()
                 WMP(i).Visible = False
+                PBList(i).Items.Clear()
             End If
         Next
         If WMP1.Visible Then
@@ -761,6 +762,7 @@ Public Class frmPlayback
         End If
         For i = 0 To 3
             If WMP(i).Visible Then
+                WMP(i).Ctlcontrols.stop()
                 AddHandler WMP(i).PlayStateChange, AddressOf pauseOnFirstFrame1
                 WMP(i).Ctlcontrols.play()
             End If
