@@ -157,11 +157,6 @@ Public Class ScheduleTests
         db.CloseDB()
     End Function
 
-    ''' <summary>
-    ''' Camera 1 has a weekly half hour that covers now, camera 2 a dated period from this minute to
-    ''' the next. A period ends on a whole minute at the soonest, so this test waits for that minute
-    ''' (under a minute).
-    ''' </summary>
     ''' <summary>Pumps, looking at done only every half second: reading the index for a minute on end would load the machine.</summary>
     Private Function Slowly(ByVal done As Func(Of Boolean), ByVal ms As Integer) As Boolean
         Dim until As Date = Now.AddMilliseconds(ms)
@@ -171,6 +166,11 @@ Public Class ScheduleTests
         Return done()
     End Function
 
+    ''' <summary>
+    ''' Camera 1 has a weekly half hour that covers now, camera 2 a dated period from this minute to
+    ''' the next. A period ends on a whole minute at the soonest, so this test waits for that minute
+    ''' (under a minute).
+    ''' </summary>
     <Fact>
     Public Sub ScheduleModeRecordsEachCameraFromItsBeginToItsEnd()
         Pump(Function() Now.Second < 50, 15000)
