@@ -425,11 +425,13 @@ Partial Public Class frmMain
                 Ret = SScheduleStart(Me.Handle, 3328, 3329, 3330, 3331, TimeNow, spath)
             End If
 
-            ' Channels above the new channel count are disconnected and their settings blanked,
-            ' but only if they still have an IP.
+            ' Channels above the new channel count are disconnected, their retry stopped (it would
+            ' connect a camera set on the channel later) and their settings blanked, but only if they
+            ' still have an IP.
             For ii = nowChan To MaxChannel - 1
                 If dev_ip(ii) <> "" Then
                     Call VDisconnect(ii)
+                    CamTimer(ii).Enabled = False
                     dev_onrec(ii) = False
                     pnlCam(ii).Visible = False
                     Call VEndRecord(ii)
